@@ -311,18 +311,6 @@ Module GlobalVariables
     Public Const CODE_SUPPLIER_WE As String = "52"
 
 
-    ''' <summary>
-    ''' Unicode with the W aliases passes strings as UTF-16, so accented section and key names
-    ''' survive the round trip.
-    ''' </summary>
-    Public Declare Unicode Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringW" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
-    ''' <summary>
-    ''' The result comes back through lpReturnedString, so the caller must pass a string already
-    ''' holding at least nSize characters. The return value is the number of characters copied,
-    ''' without the terminating null, and the result should be cut to that length. A name in
-    ''' lpFileName without a directory is looked up in the Windows directory.
-    ''' </summary>
-    Public Declare Unicode Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringW" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
 
     ''' <summary>
     ''' The language constants number the grid columns 0 to 33 with no gaps. Inserting a language

@@ -34,9 +34,9 @@ Partial Public Class M_Form
     End Sub
     Public Sub OpenFileDialog1_FileOk(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk
         Dim sTmpFileName As String = OpenFileDialog1.FileName
-        ' Only the file name after the last backslash is kept and written to the INI, e.g.
-        ' "...\Lists\Tarif.csv" gives "Tarif.csv".
-        Dim res() As String = sTmpFileName.Split("\"c)
+        ' Only the file name after the last backslash or slash is kept and written to the INI,
+        ' e.g. "...\Lists\Tarif.csv" or ".../Lists/Tarif.csv" gives "Tarif.csv".
+        Dim res() As String = sTmpFileName.Split("\"c, "/"c)
         GsFileNameSetCsv = res(res.Length - 1)
         GsSupplierName = FindSupplierNameInCSVFile()
         INIWrite(PathName.Dir, "BlockSets", "Open", GsFileNameSetCsv)
@@ -278,7 +278,7 @@ Partial Public Class M_Form
 
             GsFileNameSetCsv = NPriceListeChoice_CBX.Text
 
-            NPriceListeChoice_CBX.SelectedItem = NPriceListeChoice_CBX.Items.IndexOf(GsFileNameSetCsv)
+            NPriceListeChoice_CBX.SelectedIndex = NPriceListeChoice_CBX.Items.IndexOf(GsFileNameSetCsv)
 
             ' The INI "Open" key is written before anything is loaded, because the window title is
             ' re-read from it further down.
@@ -425,7 +425,7 @@ Partial Public Class M_Form
 
         GsPathFileName = OpenFileDialog2.FileName
 
-        Dim res() As String = GsPathFileName.Split("\"c)
+        Dim res() As String = GsPathFileName.Split("\"c, "/"c)
         ' As in OpenFileDialog1_FileOk, only the last path segment is stored under "Open"; the
         ' full path stays in GsPathFileName.
         GsFileNameSetCsv = res(res.Length - 1)

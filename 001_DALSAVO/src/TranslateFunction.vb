@@ -10,7 +10,9 @@ Module TranslateFunction
     Const UNDER_SCORE = "_"
 
     ''' <summary>
-    ''' Absolute paths to the designer source files read by GenerateTranslateTextInDGV.
+    ''' Default paths to the designer source files read by GenerateTranslateTextInDGV. The keys
+    ''' TranslateMainForm and TranslateSettingForm of space.ini's [BlockSets] section point them at
+    ''' this machine's M_Form.Designer.vb and Sg_Form.Designer.vb.
     ''' </summary>
     Dim sPathFileTextMainForm As String = "C:\Visual Studio 2012\Projects\TTCalculDesPrixDeSets_GENERIQUE\DalsaVo\MainForm.Designer.vb"
     Dim sPathFileTextSettingForm As String = "C:\Visual Studio 2012\Projects\TTCalculDesPrixDeSets_GENERIQUE\DalsaVo\SettingForm.Designer.vb"
@@ -44,10 +46,10 @@ Module TranslateFunction
         Dim sTxtToReplace As String = ""
 
         'Lecture des fichiers texte
-        sFileMainForm = System.IO.File.ReadAllLines(sPathFileTextMainForm)
-        ' Both designer files must exist at these absolute paths, or ReadAllLines throws before
-        ' the grid is touched.
-        sFileSettingForm = System.IO.File.ReadAllLines(sPathFileTextSettingForm)
+        sFileMainForm = System.IO.File.ReadAllLines(INIRead(SpaceIni.PathName.Dir, "BlockSets", "TranslateMainForm", sPathFileTextMainForm))
+        ' Both designer files must exist at these paths, or ReadAllLines throws before the grid is
+        ' touched.
+        sFileSettingForm = System.IO.File.ReadAllLines(INIRead(SpaceIni.PathName.Dir, "BlockSets", "TranslateSettingForm", sPathFileTextSettingForm))
 
         'Concaténation des fichiers
         sllFile.Clear()

@@ -359,6 +359,14 @@ Partial Module UsefulFunction
 		
 	End Sub
 	
+	Private Sub DebugAll(ByVal ParamArray aValues() As Object)
+		MsgBox(String.Join(vbCrLf, aValues), MsgBoxStyle.OkOnly, "GbDebugAll")
+	End Sub
+	
+	Private Sub DebugAllIncl(ByVal ParamArray aValues() As Object)
+		MsgBox(String.Join(vbCrLf, aValues), MsgBoxStyle.OkOnly, "GbDebugAllIncl")
+	End Sub
+	
 	''' <summary>
 	''' Adds the magnitudes of negative gaps only; positive gaps count as zero. For example, (-5, 3,
 	''' -2) gives 7.

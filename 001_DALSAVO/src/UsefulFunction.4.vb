@@ -1,7 +1,5 @@
 Module UsefulFunction
     'Cste Object Info
-    Private Const OBJINFO_MODELCODE = 65   'Get model code
-    Private Const OBJINFO_MODELPRICECOLUMN = 66
     Private Const CSV_COL_WORKTOP_PRICE_SET As Integer = 11
     Private Const CSV_NB_OF_COLUMN As Integer = 13
 
@@ -9,7 +7,6 @@ Module UsefulFunction
     Private decCvente As Decimal
 
 #Region "Ressources Mobilier"
-    Public sRefSupplierKitName As String
 #End Region
 
 #Region "Certains de fabriquant"
