@@ -320,7 +320,9 @@ Partial Module UsefulFunction
                 ' Sorted ascending by quoted total, so row 0 holds the cheapest set, whose
                 ' reference goes to the cheapest flagging below. If the sort throws, the error is
                 ' shown and sLastProcessedSetRef stays empty.
-                GfForm.NSETLIST_DGV.Sort(GfForm.NSETLIST_DGV.Columns(2), System.ComponentModel.ListSortDirection.Ascending)
+                ' The rows are compared on the column's values: Mono's column sort parses the
+                ' currency-formatted text and throws.
+                GfForm.NSETLIST_DGV.Sort(Comparer(Of DataGridViewRow).Create(Function(a, b) CDbl(a.Cells(2).Value).CompareTo(CDbl(b.Cells(2).Value))))
                 sLastProcessedSetRef = GfForm.NSETLIST_DGV(0, 0).Value
             End If
 
