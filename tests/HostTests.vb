@@ -27,24 +27,84 @@ Public Class HostTests
     End Sub
 
     <Fact>
-    Public Sub MainFillsThePricingWindowFromTheScene()
+    Public Sub MainFillsThePricingWindowAndCancelWritesNothing()
         Ui.Run(Sub()
                    Install.Start()
-                   Dim rows As New List(Of String)
-                   Ui.OnShown(GfForm, Sub(f)
-                                             For Each row As DataGridViewRow In f.NSETLIST_DGV.Rows
-                                                 rows.Add(String.Join(";", row.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.FormattedValue))))
-                                             Next
-                                             For Each row As DataGridViewRow In f.NGDS_DGV.Rows
-                                                 rows.Add("G " & String.Join(";", row.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.FormattedValue))))
-                                             Next
-                                             rows.Add("SETPRICE=" & f.SETPRICE_TBX.Text & " TOTAL=" & f.NTOTALAMOUNTESTIMATE_TBX.Text & " combo=" & f.NPriceListeChoice_CBX.Text & " disc=" & f.NSETDISCOUNT_TBX.Text & " max=" & f.NMAXSETDISCOUNT_TBX.Text)
-                                             f.NCancel_BTN.PerformClick()
-                                         End Sub)
-                   Dim result As Boolean
+                   Dim sets As New List(Of String)
+                   Dim furniture As String = ""
+                   Assert.True(Install.OpenWindow(Sub(f)
+                                                      Assert.Equal("Schuller_Test.csv", f.NPriceListeChoice_CBX.Text)
+                                                      sets.AddRange(f.NSETLIST_DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                                                      furniture = CDbl(f.NGDS_DGV.Item(1, 0).Value) & " / " & CDbl(f.NGDS_DGV.Item(2, 0).Value)
+                                                      f.NCancel_BTN.PerformClick()
+                                                  End Sub))
+                   ' Sorted by quote; the cheapest quote is proposed.
+                   Assert.Equal({"Aucun", "SC-SET2 (proposé)", "SC-SET1", "SC-SET0"}, sets)
+                   Assert.Equal("2000 / 1500", furniture)
+                   Assert.Empty(Ui.Messages)
+                   Assert.Equal("", Install.SceneKey("KeyScnSetIsPlaced"))
+                   Assert.Equal("1000", Install.ObjectInfo(1, 43))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MainWithoutObjectsShowsTheMessage()
+        Ui.Run(Sub()
+                   Install.Start("empty.ini")
+                   Dim result As Boolean = True
                    Install.Entry("Main", result)
+                   Assert.False(result)
+                   Assert.Contains("Attention: Il n'y a pas d'objet dans la scène.", Ui.Messages)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OnFileNewAfterClearsThePlacedSet()
+        Ui.Run(Sub()
+                   Install.Start()
+                   Install.OpenWindow(Sub(f) f.NOK_BTN.PerformClick())
+                   Assert.Equal("SC-SET2", Install.SceneKey("KeySetCode"))
+                   Dim result As Boolean
+                   Install.Entry("OnFileNewAfter", result)
                    Assert.True(result)
-                   File.WriteAllText("/tmp/diag.txt", String.Join(vbLf, rows) & vbLf & " MSG " & String.Join(" // ", Ui.Messages))
+                   Assert.Equal("", Install.SceneKey("KeySetCode"))
+                   Assert.Equal("", Install.SceneKey("KeySetPrice"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GetSetCodeReportsThePlacedSet()
+        Ui.Run(Sub()
+                   Install.Start()
+                   Assert.Equal("", Install.Entry("GetSetCode"))
+                   Install.OpenWindow(Sub(f) f.NOK_BTN.PerformClick())
+                   Dim result As Boolean
+                   Assert.Equal("SC-SET2", Install.Entry("GetSetCode", result))
+                   Assert.True(result)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ValueGettersReportTheSetFigures()
+        Ui.Run(Sub()
+                   Install.Start()
+                   Dim result As Boolean = True
+                   ' Before GetSetCode has found a placed set, the getters answer nothing.
+                   Assert.Equal("", Install.Entry("GetSetPrice", result))
+                   Assert.False(result)
+                   ' SC-SET0 has less furniture than the scene: 500 points of plus-value.
+                   Install.OpenWindow(Sub(f)
+                                          f.NSETLIST_DGV_CellContentClick(f.NSETLIST_DGV, New DataGridViewCellEventArgs(5, 3))
+                                          f.NOK_BTN.PerformClick()
+                                      End Sub)
+                   Assert.Equal("SC-SET0", Install.Entry("GetSetCode"))
+                   Assert.Equal("1200,00", Install.Entry("GetSetPrice"))
+                   Assert.Equal("1500,00", Install.Entry("GetSetScnKitchenValuePoint"))
+                   Assert.Equal("500,00", Install.Entry("GetSetKitchenPlusValuePrice"))
+                   Assert.Equal("500,00 €", Install.Entry("GetSetKitchenPlusValue"))
+                   Assert.Equal("-", Install.Entry("GetSetAppliancePlusValue"))
+                   Assert.Equal("Set SC-SET0", Install.Entry("GetSetDiscountText"))
+                   Assert.Equal("Set", Install.Entry("GetNameSet"))
                End Sub)
     End Sub
 End Class

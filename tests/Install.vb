@@ -40,6 +40,22 @@ Friend Module Install
         Return Host.CallParam(block, 7)
     End Function
 
+    ''' <summary>Opens the pricing window through the host's menu command (Main); the action plays the user in it.</summary>
+    Friend Function OpenWindow(action As Action(Of DALSAVO.M_Form)) As Boolean
+        Dim result As Boolean
+        Ui.OnShown(DALSAVO.GfForm, action)
+        Entry("Main", result)
+        Return result
+    End Function
+
+    Friend Function SceneKey(key As String) As String
+        Return New Scene().SceneGetCustomInfo(0, key)
+    End Function
+
+    Friend Function ObjectInfo(id As Integer, code As Integer) As String
+        Return New Scene().ObjectGetInfo(0, id, code)
+    End Function
+
     Friend Function SpaceValue(key As String) As String
         Return DALSAVO.UsefulFunction.INIRead(SpaceIni, "BlockSets", key, "")
     End Function

@@ -62,6 +62,26 @@ Friend Module Ui
         AddHandler window.Shown, shown
     End Sub
 
+    ''' <summary>
+    ''' Called on the window thread before the call that opens the file dialog: the path is typed in
+    ''' its file name box and Open clicked, or Cancel clicked when the path is Nothing.
+    ''' </summary>
+    Friend Sub OnFileDialog(dialog As FileDialog, path As String)
+        Dim wait As New System.Windows.Forms.Timer With {.Interval = 50}
+        Dim part As Func(Of Type, String, Object) = Function(type, name) type.GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
+        AddHandler wait.Tick, Sub()
+                                  If Not CType(part(GetType(CommonDialog), "form"), Form).Visible Then Return
+                                  wait.Stop()
+                                  If path Is Nothing Then
+                                      CType(part(GetType(FileDialog), "cancelButton"), Button).PerformClick()
+                                  Else
+                                      CType(part(GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = path
+                                      CType(part(GetType(FileDialog), "openSaveButton"), Button).PerformClick()
+                                  End If
+                              End Sub
+        wait.Start()
+    End Sub
+
     Private Sub AnswerMessageBoxes(sender As Object, e As EventArgs)
         For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If box.GetType().Name = "MessageBoxForm" AndAlso box.Visible Then
