@@ -11,6 +11,7 @@ Friend Module Ui
     ''' <summary>The message boxes shown so far, as "caption: message".</summary>
     Friend ReadOnly Messages As New List(Of String)
     Friend Answer As DialogResult = DialogResult.OK
+    Private WindowFailure As Exception
 
     Private Function StartWorker() As Thread
         Dim t As New Thread(Sub()
@@ -32,9 +33,11 @@ Friend Module Ui
         Using done As New ManualResetEventSlim()
             Jobs.Add(Sub()
                          Try
+                             WindowFailure = Nothing
                              action()
+                             If WindowFailure IsNot Nothing Then failure = WindowFailure
                          Catch ex As Exception
-                             failure = ex
+                             failure = If(WindowFailure, ex)
                          Finally
                              done.Set()
                          End Try
@@ -55,7 +58,13 @@ Friend Module Ui
                     Dim wait As New System.Windows.Forms.Timer With {.Interval = 50}
                     AddHandler wait.Tick, Sub()
                                               wait.Stop()
-                                              action(window)
+                                              Try
+                                                  action(window)
+                                              Catch ex As Exception
+                                                  ' The window closes so that the call that showed it returns.
+                                                  WindowFailure = ex
+                                                  window.Close()
+                                              End Try
                                           End Sub
                     wait.Start()
                 End Sub
