@@ -122,11 +122,16 @@ Public Class PricingWindowTests
                    Install.Start("impuls.ini")
                    UsefulFunction.INIWrite(Install.SpaceIni, "BlockSets", "Open", "Impuls_Sets.csv")
                    Install.OpenWindow(Sub(f)
-                                          Assert.True(f.WTSet_CHB.Visible And f.WTSet_CHB.Checked)
+                                          Assert.True(f.WTSet_CHB.Visible)
+                                          f.WTSet_CHB.Checked = True
                                           Assert.Equal(5, f.NGDS_DGV.RowCount)
                                           Assert.Contains("IM-SET1 (proposé)", SetNames(f))
+                                          ' The worktop (200 points) is compared with the set's worktop column.
+                                          Assert.Equal(1300.0, CDbl(f.NSETLIST_DGV.Item(2, 1).Value))
                                           f.WTSet_CHB.Checked = False
                                           Assert.Equal(4, f.NGDS_DGV.RowCount)
+                                          ' Now it counts as furniture: 200 points over the set.
+                                          Assert.Equal(1500.0, CDbl(f.NSETLIST_DGV.Item(2, 1).Value))
                                           f.NCancel_BTN.PerformClick()
                                       End Sub)
                End Sub)

@@ -12,6 +12,7 @@ Friend Module Ui
     Friend ReadOnly Messages As New List(Of String)
     Friend Answer As DialogResult = DialogResult.OK
     Private WindowFailure As Exception
+    Private Deadline As DateTime
 
     Private Function StartWorker() As Thread
         Dim t As New Thread(Sub()
@@ -34,6 +35,7 @@ Friend Module Ui
             Jobs.Add(Sub()
                          Try
                              WindowFailure = Nothing
+                             Deadline = DateTime.Now.AddSeconds(20)
                              action()
                              If WindowFailure IsNot Nothing Then failure = WindowFailure
                          Catch ex As Exception
@@ -63,7 +65,7 @@ Friend Module Ui
                                               Catch ex As Exception
                                                   ' The window closes so that the call that showed it returns.
                                                   WindowFailure = ex
-                                                  window.Close()
+                                                  If window.Visible Then window.DialogResult = DialogResult.Cancel
                                               End Try
                                           End Sub
                     wait.Start()
@@ -92,6 +94,13 @@ Friend Module Ui
     End Sub
 
     Private Sub AnswerMessageBoxes(sender As Object, e As EventArgs)
+        ' A window still open at the deadline is closed, so that the test fails and the next one runs.
+        If DateTime.Now > Deadline Then
+            For Each window As Form In Application.OpenForms.Cast(Of Form)().Where(Function(w) w.Modal).ToList()
+                WindowFailure = If(WindowFailure, New TimeoutException("still open: " & window.Text))
+                window.DialogResult = DialogResult.Cancel
+            Next
+        End If
         For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If box.GetType().Name = "MessageBoxForm" AndAlso box.Visible Then
                 Dim text = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
