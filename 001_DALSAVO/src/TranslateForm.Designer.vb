@@ -90,7 +90,7 @@ Partial Class TranslateForm
         Me.Translate_DGV.Location = New System.Drawing.Point(6, 19)
         Me.Translate_DGV.Name = "Translate_DGV"
         Me.Translate_DGV.RowHeadersVisible = False
-        Me.Translate_DGV.RowTemplate.Height = 15
+        Me.Translate_DGV.RowTemplate.Height = 22
         Me.Translate_DGV.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.CellSelect
         Me.Translate_DGV.Size = New System.Drawing.Size(948, 584)
         Me.Translate_DGV.TabIndex = 0

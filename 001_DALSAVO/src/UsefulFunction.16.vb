@@ -110,9 +110,11 @@ Partial Module UsefulFunction
         ' The key is taken from the text before the item is removed, since removal changes what
         ' the box shows.
         Dim KeySpace As String = SupplierKeyInSpace(GfForm.NPriceListeChoice_CBX.Text)
-        GiId_PriceListeCBX = GfForm.NPriceListeChoice_CBX.SelectedIndex
+        Dim IdRemoved As Integer = GfForm.NPriceListeChoice_CBX.SelectedIndex
 
-        GfForm.NPriceListeChoice_CBX.Items.RemoveAt(GiId_PriceListeCBX)
+        GfForm.NPriceListeChoice_CBX.Items.RemoveAt(IdRemoved)
+        ' Mono raises SelectedIndexChanged (-1) on the removal, which stores -1 in the global.
+        GiId_PriceListeCBX = IdRemoved
 
         ' Selecting the same index picks the item that moved up into it. If the last item was
         ' removed this throws, and the previous item is selected instead, or the text is cleared
