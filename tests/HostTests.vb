@@ -34,7 +34,7 @@ Public Class HostTests
                    Dim furniture As String = ""
                    Assert.True(Install.OpenWindow(Sub(f)
                                                       Assert.Equal("Schuller_Test.csv", f.NPriceListeChoice_CBX.Text)
-                                                      sets.AddRange(f.NSETLIST_DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                                                      sets.AddRange(SetNames(f))
                                                       furniture = CDbl(f.NGDS_DGV.Item(1, 0).Value) & " / " & CDbl(f.NGDS_DGV.Item(2, 0).Value)
                                                       f.NCancel_BTN.PerformClick()
                                                   End Sub))

@@ -48,6 +48,11 @@ Friend Module Install
         Return result
     End Function
 
+    ''' <summary>The set list's first column, row by row.</summary>
+    Friend Function SetNames(f As DALSAVO.M_Form) As List(Of String)
+        Return f.NSETLIST_DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToList()
+    End Function
+
     Friend Function SceneKey(key As String) As String
         Return New Scene().SceneGetCustomInfo(0, key)
     End Function

@@ -4,10 +4,6 @@ Imports DALSAVO
 ''' <summary>The user's actions in the pricing window, through its own controls and handlers.</summary>
 Public Class PricingWindowTests
 
-    Private Shared Function SetNames(f As M_Form) As List(Of String)
-        Return f.NSETLIST_DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToList()
-    End Function
-
     <Fact>
     Public Sub ChoosingAPriceListShowsItsSets()
         Ui.Run(Sub()
