@@ -26,6 +26,16 @@ Module GlobalVariables
     ' GLOBAL DALSAVO VARIABLES AND CONSTANTS
     ' HERE FOR SHARING WITHIN DIFFERENT FORMS AND MODULES
     '====================================================
+    ''' <summary>
+    ''' Decimal separator of the current culture. A dot in a stored number or a price list is
+    ''' swapped for it before the text is parsed.
+    ''' </summary>
+    Public ReadOnly Property GsDecimalSeparator As String
+        Get
+            Return Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+        End Get
+    End Property
+
     Public Structure RetPrice
         ''' <summary>
         ''' Prices are carried as text in this structure. Callers convert them to numbers before

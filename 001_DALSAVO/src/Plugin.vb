@@ -185,6 +185,7 @@ Public Class Plugin
                 Else
                     MessageBox.Show("There is no object in the scene.", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
+                GlobalVariables.GbOk = GlobalVariables.GoAppli.EndSession(GlobalVariables.GiSessionId)
                 Return False
             End If
 
@@ -314,6 +315,7 @@ Public Class Plugin
 
         ' Returns before reading the scene when GetSetCode found no placed set.
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -336,6 +338,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -361,6 +364,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -387,6 +391,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -413,6 +418,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -436,6 +442,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -465,6 +472,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -489,6 +497,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -515,6 +524,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -538,6 +548,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -566,6 +577,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -590,6 +602,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -616,6 +629,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -639,6 +653,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -665,6 +680,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -688,6 +704,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -714,6 +731,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -737,6 +755,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -763,6 +782,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -787,6 +807,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -813,6 +834,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -838,6 +860,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -862,6 +885,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -885,6 +909,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -908,6 +933,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -932,6 +958,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -957,6 +984,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -980,6 +1008,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -1005,6 +1034,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -1028,6 +1058,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 
@@ -1054,6 +1085,7 @@ Public Class Plugin
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
 
         If SetIsPlaced = False Then
+            GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
             Return False
         End If
 

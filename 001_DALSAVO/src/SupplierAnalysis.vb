@@ -130,10 +130,11 @@ Public Class SupplierAnalysis
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''"
         ''Condition for known when is "Burger, Schuller, Studio Design, Häcker, Alno, Nolte'.''
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        If listAcceptSupplier.Contains(words(0).ToUpper()) Then
-            ' Only the upper-cased first word of the catalogue name was tested, e.g. Nobilia
-            ' Xpress gives NOBILIA. Ranks start at 1, and the first catalogue whose file name
-            ' equals GenCatFileName decides the supplier.
+        If listAcceptSupplier.Contains(words(0).ToUpper()) Or (words.Length > 1 AndAlso listAcceptSupplier.Contains((words(0) & DALSAVO.CharTool.WhiteSpace & words(1)).ToUpper())) Then
+            ' The upper-cased first word of the catalogue name, or its first two words, was
+            ' tested, e.g. Nobilia Xpress gives NOBILIA and Studio Design 2024 STUDIO DESIGN.
+            ' Ranks start at 1, and the first catalogue whose file name equals GenCatFileName
+            ' decides the supplier.
             For i As Long = 1 To Number()
                 For j As Long = 1 To CatalogsNb(i)
                     ' String.Equals is ordinal and case-sensitive, so K1 and k1 differ.

@@ -24,8 +24,7 @@ Module TranslateFunction
     Dim sListTxtMainForm As New List(Of String)
     Dim sListObjectToTranslate As New List(Of String)
     ''' <summary>
-    ''' Shared between LoadTextInDGV and SaveTextDGVinCSV. After a load it holds the fields of the
-    ''' file's last line, and its length decides how many columns a save writes.
+    ''' The fields of the last line that LoadTextInDGV read.
     ''' </summary>
     Dim sLTxt() As String = {}
 
@@ -200,14 +199,14 @@ Module TranslateFunction
 
         sLLines.Clear()
 
-        ' The number of cells written per row is sLTxt.Count, the field count of the last line
-        ' read by LoadTextInDGV, not the grid's column count.
+        ' Every column of the grid is written, so a save keeps all languages even when the file
+        ' was never loaded or its last line had fewer fields.
         For j = 0 To GfTslForm.Translate_DGV.RowCount - 1
             ' Concatenating onto Nothing starts from an empty string. Empty cells add nothing but
             ' still get their ";".
             sLine = Nothing
             'Récupère ligne par ligne
-            For i = 0 To sLTxt.Count - 1
+            For i = 0 To GfTslForm.Translate_DGV.ColumnCount - 1
 
                 ' Values are written without quoting, so a value containing ";" becomes extra
                 ' fields when the file is read back and split again.

@@ -68,22 +68,22 @@ Partial Module UsefulFunction
 
                 Param = New Parameter("GdDiffSave", "KeyScnSetDifferenceSave")
                 Dim DiffSaveStr As String = CStr(GlobalVariables.GoScene.SceneGetCustomInfo(GlobalVariables.GiSessionId, "KeyScnSetDifferenceSave"))
-                GlobalVariables.GdDiffSave = Convert.ToDouble(DiffSaveStr.Replace(".", ","))
+                GlobalVariables.GdDiffSave = Convert.ToDouble(DiffSaveStr.Replace(".", GsDecimalSeparator))
                 Param = New Parameter("GdDiffKitSave", "KeyScnSetDifferenceFurnitureSave")
                 ' The value is declared as Object, so Replace is resolved at run time. It works
                 ' only while the stored value is a string, and a Nothing value throws inside the
                 ' handler.
                 Dim DiffKitSave As Object = GlobalVariables.GoScene.SceneGetCustomInfo(GlobalVariables.GiSessionId, "KeyScnSetDifferenceFurnitureSave")
-                GlobalVariables.GdDiffKitSave = Convert.ToDouble(DiffKitSave.Replace(".", ","))
+                GlobalVariables.GdDiffKitSave = Convert.ToDouble(DiffKitSave.Replace(".", GsDecimalSeparator))
                 Param = New Parameter("GdDiffAppSave", "KeyScnSetDifferenceApplianceSave")
                 Dim DiffAppSave As Object = GlobalVariables.GoScene.SceneGetCustomInfo(GlobalVariables.GiSessionId, "KeyScnSetDifferenceApplianceSave")
-                GlobalVariables.GdDiffAppSave = Convert.ToDouble(DiffAppSave.Replace(".", ","))
+                GlobalVariables.GdDiffAppSave = Convert.ToDouble(DiffAppSave.Replace(".", GsDecimalSeparator))
                 Param = New Parameter("GdDiffAccSave", "KeyScnSetDifferenceAccessorieSave")
                 Dim DiffAccSave As Object = GlobalVariables.GoScene.SceneGetCustomInfo(GlobalVariables.GiSessionId, "KeyScnSetDifferenceAccessorieSave")
-                GlobalVariables.GdDiffAccSave = Convert.ToDouble(DiffAccSave.Replace(".", ","))
+                GlobalVariables.GdDiffAccSave = Convert.ToDouble(DiffAccSave.Replace(".", GsDecimalSeparator))
                 Param = New Parameter("GdTotReelSaveDiff", "KeyScnSetTotalRealSaveDifference")
                 Dim TotReelSaveDiff As Object = GlobalVariables.GoScene.SceneGetCustomInfo(GlobalVariables.GiSessionId, "KeyScnSetTotalRealSaveDifference")
-                GlobalVariables.GdTotReelSaveDiff = Convert.ToDouble(TotReelSaveDiff.Replace(".", ","))
+                GlobalVariables.GdTotReelSaveDiff = Convert.ToDouble(TotReelSaveDiff.Replace(".", GsDecimalSeparator))
 
                 Param = New Parameter("GsSetRef", "KeyScnSetReference")
                 GlobalVariables.GsSetRef = GlobalVariables.GoScene.SceneGetCustomInfo(GlobalVariables.GiSessionId, "KeyScnSetReference")
@@ -275,27 +275,26 @@ Partial Module UsefulFunction
             ' deleted. In that case they work on the defaults and on whatever was read before the
             ' failure.
             Try
-                ' CDbl also parses with the current culture, so the same dot-to-comma rule
-                ' applies. Only the point and HT values that were blanked to "0" above are
+                ' CDbl also parses with the current culture, after the same dot swap. Only the point and HT values that were blanked to "0" above are
                 ' protected. An empty kitchen, appliance or accessory point set, HT set or HT
                 ' amount makes CDbl throw, which shows message (2) and deletes the set.
-                GlobalVariables.GdKitchenPointSet = CDbl(valueGdKitchenPointSet.Replace(".", ",")) 'Point      
-                GlobalVariables.GdKitchenHTSet = CDbl(valueGdKitchenHTSet.Replace(".", ",")) 'HT      
-                GlobalVariables.GdWorkTopPointSet = CDbl(valueGdWorkTopPointSet.Replace(".", ",")) 'Point      
-                GlobalVariables.GdWorkTopHTSet = CDbl(valueGdWorkTopHTSet.Replace(".", ",")) 'HT      
-                GlobalVariables.GdAppliancePointSet = CDbl(valueGdAppliancePointSet.Replace(".", ",")) 'Point      
-                GlobalVariables.GdApplianceHTSet = CDbl(valueGdApplianceHTSet.Replace(".", ",")) 'HT      
-                GlobalVariables.GdAccessoriePointSet = CDbl(valueGdAccessoriePointSet.Replace(".", ",")) 'Point      
-                GlobalVariables.GdAccessorieHTSet = CDbl(valueGdAccessorieHTSet.Replace(".", ",")) 'HT      
-                GlobalVariables.GdAmountHTKitchenSet = CDbl(valueGdAmountHTKitchenSet.Replace(".", ",")) 'HT      
-                GlobalVariables.GdAmountHTWorkTopSet = CDbl(valueGdAmountHTWorkTopSet.Replace(".", ",")) 'HT      
-                GlobalVariables.GdAmountHTApplianceSet = CDbl(valueGdAmountHTApplianceSet.Replace(".", ",")) 'HT      
-                GlobalVariables.GdAmountHTAccessorieSet = CDbl(valueGdAmountHTAccessorieSet.Replace(".", ",")) 'HT      
-                GlobalVariables.GdAmountHTAccessorieSet = CDbl(valueGdAmountHTAccessorieSet.Replace(".", ",")) 'HT      
-                GlobalVariables.GdAmountPointKitchenSet = CDbl(valueGdAmountPointKitchenSet.Replace(".", ",")) 'Point      
-                GlobalVariables.GdAmountPointWorkTopSet = CDbl(valueGdAmountPointWorkTopSet.Replace(".", ",")) 'Point      
-                GlobalVariables.GdAmountPointApplianceSet = CDbl(valueGdAmountPointApplianceSet.Replace(".", ",")) 'Point      
-                GlobalVariables.GdAmountPointAccessorieSet = CDbl(valueGdAmountPointAccessorieSet.Replace(".", ",")) 'Point      
+                GlobalVariables.GdKitchenPointSet = CDbl(valueGdKitchenPointSet.Replace(".", GsDecimalSeparator)) 'Point      
+                GlobalVariables.GdKitchenHTSet = CDbl(valueGdKitchenHTSet.Replace(".", GsDecimalSeparator)) 'HT      
+                GlobalVariables.GdWorkTopPointSet = CDbl(valueGdWorkTopPointSet.Replace(".", GsDecimalSeparator)) 'Point      
+                GlobalVariables.GdWorkTopHTSet = CDbl(valueGdWorkTopHTSet.Replace(".", GsDecimalSeparator)) 'HT      
+                GlobalVariables.GdAppliancePointSet = CDbl(valueGdAppliancePointSet.Replace(".", GsDecimalSeparator)) 'Point      
+                GlobalVariables.GdApplianceHTSet = CDbl(valueGdApplianceHTSet.Replace(".", GsDecimalSeparator)) 'HT      
+                GlobalVariables.GdAccessoriePointSet = CDbl(valueGdAccessoriePointSet.Replace(".", GsDecimalSeparator)) 'Point      
+                GlobalVariables.GdAccessorieHTSet = CDbl(valueGdAccessorieHTSet.Replace(".", GsDecimalSeparator)) 'HT      
+                GlobalVariables.GdAmountHTKitchenSet = CDbl(valueGdAmountHTKitchenSet.Replace(".", GsDecimalSeparator)) 'HT      
+                GlobalVariables.GdAmountHTWorkTopSet = CDbl(valueGdAmountHTWorkTopSet.Replace(".", GsDecimalSeparator)) 'HT      
+                GlobalVariables.GdAmountHTApplianceSet = CDbl(valueGdAmountHTApplianceSet.Replace(".", GsDecimalSeparator)) 'HT      
+                GlobalVariables.GdAmountHTAccessorieSet = CDbl(valueGdAmountHTAccessorieSet.Replace(".", GsDecimalSeparator)) 'HT      
+                GlobalVariables.GdAmountHTAccessorieSet = CDbl(valueGdAmountHTAccessorieSet.Replace(".", GsDecimalSeparator)) 'HT      
+                GlobalVariables.GdAmountPointKitchenSet = CDbl(valueGdAmountPointKitchenSet.Replace(".", GsDecimalSeparator)) 'Point      
+                GlobalVariables.GdAmountPointWorkTopSet = CDbl(valueGdAmountPointWorkTopSet.Replace(".", GsDecimalSeparator)) 'Point      
+                GlobalVariables.GdAmountPointApplianceSet = CDbl(valueGdAmountPointApplianceSet.Replace(".", GsDecimalSeparator)) 'Point      
+                GlobalVariables.GdAmountPointAccessorieSet = CDbl(valueGdAmountPointAccessorieSet.Replace(".", GsDecimalSeparator)) 'Point      
             Catch ex As Exception
                 ' A conversion failure here is handled the same way as a read failure: the user is
                 ' told, and the set is removed from the object and the scene.

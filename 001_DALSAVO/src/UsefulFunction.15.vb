@@ -8,7 +8,7 @@ Partial Module UsefulFunction
     ''' Spreads the target quote total over the selected headings on floor 0, sector 0. It then
     ''' corrects for items whose price was edited since the last run, and finally puts the remaining
     ''' difference on a single item. Scene events are masked for the whole run and set back to All
-    ''' at the end, or at the early exit inside the last loop.
+    ''' when it ends, also when a pass throws.
     ''' </summary>
     Public Sub CalculateSetToEstimate(ByVal iSessionId As Integer, ByVal oAppli As Object, ByVal oScene As Object)
 
@@ -127,6 +127,8 @@ Partial Module UsefulFunction
         ''''''''''''''''''''''''''
         Dim bDisableEvents As Integer = GoScene.SceneSetEventMask(iSessionId, _
                                                                   SceneEnum.ObjectEventMask.None)
+        ' Events are set back to All in the Finally at the end, even when a later pass throws.
+        Try
 
         ' An exception ends the first pass at the current heading. Headings priced before it keep
         ' their new price, and the rest of the method runs on whatever arOrderPrice holds by then.
@@ -162,27 +164,27 @@ Partial Module UsefulFunction
                         Dim sPrice As String = ""
 
                         ' Ranks 0-3 are kitchen, 6 is accessory and 4 is appliance. Any other rank
-                        ' leaves sPrice empty, and that value is still written below.
+                        ' leaves sPrice empty, and the item keeps its price.
                         Select Case sHeading
 
                             Case "0", "1", "2", "3" 'kitchen
 
                                 '1st step
-                                dFirst = GdCountKitchenPoint / dCountTotalPoint * (dTotalAmountEstimate / CDbl(GsPointValueKitSave.Replace(".", ",")))
+                                dFirst = GdCountKitchenPoint / dCountTotalPoint * (dTotalAmountEstimate / CDbl(GsPointValueKitSave.Replace(".", GsDecimalSeparator)))
                                 sInvoicePrice = oScene.ObjectGetInfo(iSessionId, iIdOHead, OBJINFO_PRICE)
 
-                                ' Stored prices may use a dot as separator. It is swapped for a
-                                ' comma before CDbl, and the rounded Double goes back to a String
+                                ' Stored prices may use a dot as separator. It is swapped for the
+                                ' culture's separator before CDbl, and the rounded Double goes back to a String
                                 ' through the current culture.
-                                sInvoicePrice = Math.Round(CDbl(sInvoicePrice.Replace(".", ",")), 2)
+                                sInvoicePrice = Math.Round(CDbl(sInvoicePrice.Replace(".", GsDecimalSeparator)), 2)
 
                                 ' Gives the item's share of the group. Continuing the example, an
                                 ' invoice price of 100 gives 100 / 600 * 3600 = 600, and with a
                                 ' coefficient of 1.5 that is 400.
-                                sPrice = Math.Round(CDbl(sInvoicePrice.Replace(".", ",")) / GdCountKitchenPoint * dFirst / CDbl(GsCoefVKitchen.Replace(".", ",")), 2)
+                                sPrice = Math.Round(CDbl(sInvoicePrice.Replace(".", GsDecimalSeparator)) / GdCountKitchenPoint * dFirst / CDbl(GsCoefVKitchen.Replace(".", GsDecimalSeparator)), 2)
 
-                                dCountKeyInfo += CDbl(sInvoicePrice.Replace(".", ","))
-                                dCountLostPoint += CDbl(sPrice.Replace(".", ","))
+                                dCountKeyInfo += CDbl(sInvoicePrice.Replace(".", GsDecimalSeparator))
+                                dCountLostPoint += CDbl(sPrice.Replace(".", GsDecimalSeparator))
 
                                 ' Records id;invoice;proposal. The later passes compare the
                                 ' scene's current price against this record to find items the user
@@ -207,13 +209,13 @@ Partial Module UsefulFunction
                             Case "6" 'accessory
 
                                 '2nd step
-                                dSecond = (GdCountAccessoriePoint / dCountTotalPoint * (dTotalAmountEstimate / CDbl(GsPointValueAccSave.Replace(".", ","))))
+                                dSecond = (GdCountAccessoriePoint / dCountTotalPoint * (dTotalAmountEstimate / CDbl(GsPointValueAccSave.Replace(".", GsDecimalSeparator))))
 
                                 sInvoicePrice = oScene.ObjectGetInfo(iSessionId, iIdOHead, OBJINFO_PRICE)
 
-                                sInvoicePrice = Math.Round(CDbl(sInvoicePrice.Replace(".", ",")), 2)
+                                sInvoicePrice = Math.Round(CDbl(sInvoicePrice.Replace(".", GsDecimalSeparator)), 2)
 
-                                sPrice = Math.Round((CDbl(sInvoicePrice.Replace(".", ",")) / GdCountAccessoriePoint * dSecond) / CDbl(GsCoefVAccessorie.Replace(".", ",")), 2)
+                                sPrice = Math.Round((CDbl(sInvoicePrice.Replace(".", GsDecimalSeparator)) / GdCountAccessoriePoint * dSecond) / CDbl(GsCoefVAccessorie.Replace(".", GsDecimalSeparator)), 2)
 
                                 arOrderPrice.Add(iIdOHead & ";" & sInvoicePrice & ";" & sPrice)
 
@@ -233,15 +235,15 @@ Partial Module UsefulFunction
                             Case "4"
 
                                 '3rd step
-                                dThird = (GdCountAppliancePoint / dCountTotalPoint * (dTotalAmountEstimate / CDbl(GsPointValueAppSave.Replace(".", ","))))
+                                dThird = (GdCountAppliancePoint / dCountTotalPoint * (dTotalAmountEstimate / CDbl(GsPointValueAppSave.Replace(".", GsDecimalSeparator))))
 
                                 sInvoicePrice = oScene.ObjectGetInfo(iSessionId, iIdOHead, OBJINFO_PRICE)
 
-                                sInvoicePrice = Math.Round(CDbl(sInvoicePrice.Replace(".", ",")), 2)
+                                sInvoicePrice = Math.Round(CDbl(sInvoicePrice.Replace(".", GsDecimalSeparator)), 2)
 
                                 ' This value is not rounded, unlike the kitchen and accessory
                                 ' prices, so the full-precision string is stored.
-                                sPrice = (CDbl(sInvoicePrice.Replace(".", ",")) / GdCountAppliancePoint * dThird) / CDbl(GsCoefVAppliance.Replace(".", ","))
+                                sPrice = (CDbl(sInvoicePrice.Replace(".", GsDecimalSeparator)) / GdCountAppliancePoint * dThird) / CDbl(GsCoefVAppliance.Replace(".", GsDecimalSeparator))
 
                                 arOrderPrice.Add(iIdOHead & ";" & sInvoicePrice & ";" & sPrice)
 
@@ -260,7 +262,7 @@ Partial Module UsefulFunction
 
                         End Select
 
-                        GbOk = oScene.ObjectSetInfo(iSessionId, iIdOHead, sPrice, OBJINFO_PRICE) 'price
+                        If sPrice <> "" Then GbOk = oScene.ObjectSetInfo(iSessionId, iIdOHead, sPrice, OBJINFO_PRICE) 'price
 
                     End If
 
@@ -351,10 +353,10 @@ Partial Module UsefulFunction
                         ' Lowers each price in proportion to its size: price * (1 - remainder /
                         ' points). For example, 200 with a remainder of 10 over 1000 points gives
                         ' 198.
-                        dRemainderWorktopPrice = Math.Round(dPriceKinvoice.Replace(".", ",") - lRemainderTotal / dCountTotalPointRemainder * dPriceKinvoice.Replace(".", ","), 2)
+                        dRemainderWorktopPrice = Math.Round(dPriceKinvoice.Replace(".", GsDecimalSeparator) - lRemainderTotal / dCountTotalPointRemainder * dPriceKinvoice.Replace(".", GsDecimalSeparator), 2)
 
                         sCoefStep1 = dRemainderWorktopPrice
-                        dSumOfRemainderWorktopPrice += Math.Round(dPriceKinvoice.Replace(".", ",") - dRemainderWorktopPrice, 2)
+                        dSumOfRemainderWorktopPrice += Math.Round(dPriceKinvoice.Replace(".", GsDecimalSeparator) - dRemainderWorktopPrice, 2)
 
                         GbOk = oScene.ObjectSetInfo(iSessionId, iIdOHeadObj, sCoefStep1, OBJINFO_PRICE)
 
@@ -394,14 +396,14 @@ Partial Module UsefulFunction
                 End If
                 Select Case sTypeObjObj
                     Case "0", "1", "2", "3"
-                        sHeading = sHeading.Replace(".", ",") * GsPointValueKitSave.Replace(".", ",") * GsCoefVKitchen.Replace(".", ",")
+                        sHeading = sHeading.Replace(".", GsDecimalSeparator) * GsPointValueKitSave.Replace(".", GsDecimalSeparator) * GsCoefVKitchen.Replace(".", GsDecimalSeparator)
                     Case "6"
-                        sHeading = sHeading.Replace(".", ",") * GsPointValueAccSave.Replace(".", ",") * GsCoefVAccessorie.Replace(".", ",")
+                        sHeading = sHeading.Replace(".", GsDecimalSeparator) * GsPointValueAccSave.Replace(".", GsDecimalSeparator) * GsCoefVAccessorie.Replace(".", GsDecimalSeparator)
                     Case "4"
-                        sHeading = sHeading.Replace(".", ",") * GsPointValueAppSave.Replace(".", ",") * GsCoefVAppliance.Replace(".", ",")
+                        sHeading = sHeading.Replace(".", GsDecimalSeparator) * GsPointValueAppSave.Replace(".", GsDecimalSeparator) * GsCoefVAppliance.Replace(".", GsDecimalSeparator)
                 End Select
 
-                dTestTotalAmountEstimate += CDbl(sHeading.Replace(".", ","))
+                dTestTotalAmountEstimate += CDbl(sHeading.Replace(".", GsDecimalSeparator))
             Next
 
             dTestTotalAmountEstimate -= dSumOfAllOtherItem
@@ -423,16 +425,16 @@ Partial Module UsefulFunction
                 ' The excess is turned into points with the kitchen coefficient and point value
                 ' for every item, whatever its group. For example, an excess of 30 with a
                 ' coefficient of 1.5 and a point value of 2 gives 10.
-                dLostPointKit = dAmountLostPoint / CDbl(GsCoefVKitchen.Replace(".", ",")) / CDbl(GsPointValueKitSave.Replace(".", ","))
+                dLostPointKit = dAmountLostPoint / CDbl(GsCoefVKitchen.Replace(".", GsDecimalSeparator)) / CDbl(GsPointValueKitSave.Replace(".", GsDecimalSeparator))
 
-                If sNewPriceK = "" OrElse CDbl(sNewPriceK.Replace(".", ",")) < dAmountLostPoint Then
+                If sNewPriceK = "" OrElse CDbl(sNewPriceK.Replace(".", GsDecimalSeparator)) < dAmountLostPoint Then
                     iReturnCode += 1
                 Else
                     Exit Do
                 End If
             Loop
 
-            dAItem = CDbl(sNewPriceK.Replace(".", ",")) - dLostPointKit
+            dAItem = CDbl(sNewPriceK.Replace(".", GsDecimalSeparator)) - dLostPointKit
             ' The new price is written through CStr, so it uses the current culture's separator.
             GbOk = oScene.ObjectSetInfo(iSessionId, iSelObj, CStr(dAItem), OBJINFO_PRICE)
         End If
@@ -441,8 +443,10 @@ Partial Module UsefulFunction
         ' END OF DISABLE EVENTS (RESTORE EVENTS)
         ''''''''''''''''''''''''''
 
+        Finally
         bDisableEvents = GoScene.SceneSetEventMask(iSessionId, _
                                                            SceneEnum.ObjectEventMask.All)
+        End Try
 
     End Sub
 

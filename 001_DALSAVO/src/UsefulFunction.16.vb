@@ -70,13 +70,13 @@ Partial Module UsefulFunction
                     MessageBox.Show("Diese Datei ist bereits vorhanden.", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                 ElseIf GLanguage = "HUN" Then
-                    MessageBox.Show("Ez a fájl már létezik.", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show("Ez a fájl már létezik.", "Információ", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                 ElseIf GLanguage = "ROM" Then
-                    MessageBox.Show("Acest fişier este deja prezent.", "Információ", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show("Acest fişier este deja prezent.", "Informaţii", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                 Else
-                    MessageBox.Show("This file is already present.", "Informaţii", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show("This file is already present.", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                 End If
                 Exit Sub

@@ -213,7 +213,7 @@ Partial Module UsefulFunction
 		
 		dDiffTemp = 0
 		' Local to each call, so the tie-break minimum restarts with every file scan. It holds the
-		' lowest code among lines saved during this call.
+		' code of the line saved last during this call.
 		iCountMinPrice = 100000
 		dCodeGroup = 0
 		dTotReelDiff = 0
@@ -230,8 +230,8 @@ Partial Module UsefulFunction
 				sPrice = GetStringFromListPosition(sData, iColTotPointWorkTop)
 				
 				If GlobalVariables.GfForm.WTSet_CHB.CheckState = CheckState.Unchecked Then
-					dDiffKitTemp = System.Math.Abs(Convert.ToDouble(sAmountKitchen.Replace(".", ",")) - dPointKitchen)
-					dPriceKitSet = Convert.ToDouble(sAmountKitchen.Replace(".", ",")) - dPointKitchen
+					dDiffKitTemp = System.Math.Abs(Convert.ToDouble(sAmountKitchen.Replace(".", GsDecimalSeparator)) - dPointKitchen)
+					dPriceKitSet = Convert.ToDouble(sAmountKitchen.Replace(".", GsDecimalSeparator)) - dPointKitchen
 					
 					sPrice = "0"
 					dDiffWorkTop = 0
@@ -241,12 +241,12 @@ Partial Module UsefulFunction
 					' points minus worktop points, and the worktop column is compared separately.
 					' For example, kitchen 120 including worktop 20, against a line with kitchen
 					' 95 and worktop 25: gaps |95-100| = 5 and |25-20| = 5.
-					dDiffKitTemp = System.Math.Abs(Convert.ToDouble(sAmountKitchen.Replace(".", ",")) - System.Math.Abs(dPointKitchen - dPointWorkTop))
-					dPriceKitSet = Convert.ToDouble(sAmountKitchen.Replace(".", ",")) - (dPointKitchen - dPointWorkTop)
+					dDiffKitTemp = System.Math.Abs(Convert.ToDouble(sAmountKitchen.Replace(".", GsDecimalSeparator)) - System.Math.Abs(dPointKitchen - dPointWorkTop))
+					dPriceKitSet = Convert.ToDouble(sAmountKitchen.Replace(".", GsDecimalSeparator)) - (dPointKitchen - dPointWorkTop)
 					
 					sPrice = sPrice
-					dDiffWorkTop = Convert.ToDouble(sPrice.Replace(".", ",")) - dPointWorkTop
-					dDiffWorkTopTemp = System.Math.Abs(Convert.ToDouble(sPrice.Replace(".", ",")) - dPointWorkTop)
+					dDiffWorkTop = Convert.ToDouble(sPrice.Replace(".", GsDecimalSeparator)) - dPointWorkTop
+					dDiffWorkTopTemp = System.Math.Abs(Convert.ToDouble(sPrice.Replace(".", GsDecimalSeparator)) - dPointWorkTop)
 				End If
 				
 				Dim sAmountApp As String
@@ -267,11 +267,11 @@ Partial Module UsefulFunction
 				
 				sGroupCode = GetStringFromListPosition(sData, 3)
 				
-				dPriceAppSet = Convert.ToDouble(sAmountApp.Replace(".", ",")) - dPointAppliance
-				dPriceAccSet = Convert.ToDouble(sAmountAcc.Replace(".", ",")) - dPointAccessorie
+				dPriceAppSet = Convert.ToDouble(sAmountApp.Replace(".", GsDecimalSeparator)) - dPointAppliance
+				dPriceAccSet = Convert.ToDouble(sAmountAcc.Replace(".", GsDecimalSeparator)) - dPointAccessorie
 				
-				dDiffAppTemp = System.Math.Abs(Convert.ToDouble(sAmountApp.Replace(".", ",")) - dPointAppliance)
-				dDiffAccTemp = System.Math.Abs(Convert.ToDouble(sAmountAcc.Replace(".", ",")) - dPointAccessorie)
+				dDiffAppTemp = System.Math.Abs(Convert.ToDouble(sAmountApp.Replace(".", GsDecimalSeparator)) - dPointAppliance)
+				dDiffAccTemp = System.Math.Abs(Convert.ToDouble(sAmountAcc.Replace(".", GsDecimalSeparator)) - dPointAccessorie)
 				
 				dCodeGroup = Convert.ToDouble(sGroupCode)
 				
@@ -282,26 +282,24 @@ Partial Module UsefulFunction
 				'Conditions to select the right set if no affordable set
 				If System.Math.Round(dDiffKitTemp + dDiffAppTemp + dDiffAccTemp + dDiffWorkTopTemp, 2) < GlobalVariables.GdDiffSave Then
 					
-					GlobalVariables.GdAmountHTKitchenSet = Convert.ToDouble(sAmountHTKitchen.Replace(".", ","))
-					GlobalVariables.GdAmountHTWorkTopSet = Convert.ToDouble(sAmountHTWorkTop.Replace(".", ","))
-					GlobalVariables.GdAmountHTApplianceSet = Convert.ToDouble(sAmountHTAppliance.Replace(".", ","))
-					GlobalVariables.GdAmountHTAccessorieSet = Convert.ToDouble(sAmountHTAccessorie.Replace(".", ","))
+					GlobalVariables.GdAmountHTKitchenSet = Convert.ToDouble(sAmountHTKitchen.Replace(".", GsDecimalSeparator))
+					GlobalVariables.GdAmountHTWorkTopSet = Convert.ToDouble(sAmountHTWorkTop.Replace(".", GsDecimalSeparator))
+					GlobalVariables.GdAmountHTApplianceSet = Convert.ToDouble(sAmountHTAppliance.Replace(".", GsDecimalSeparator))
+					GlobalVariables.GdAmountHTAccessorieSet = Convert.ToDouble(sAmountHTAccessorie.Replace(".", GsDecimalSeparator))
 					
-					GlobalVariables.GdAmountPointKitchenSet = Convert.ToDouble(sAmountKitchen.Replace(".", ","))
-					GlobalVariables.GdAmountPointWorkTopSet = Convert.ToDouble(sPrice.Replace(".", ","))
+					GlobalVariables.GdAmountPointKitchenSet = Convert.ToDouble(sAmountKitchen.Replace(".", GsDecimalSeparator))
+					GlobalVariables.GdAmountPointWorkTopSet = Convert.ToDouble(sPrice.Replace(".", GsDecimalSeparator))
 					
-					GlobalVariables.GdAmountPointApplianceSet = Convert.ToDouble(sAmountApp.Replace(".", ","))
-					GlobalVariables.GdAmountPointAccessorieSet = Convert.ToDouble(sAmountAcc.Replace(".", ","))
+					GlobalVariables.GdAmountPointApplianceSet = Convert.ToDouble(sAmountApp.Replace(".", GsDecimalSeparator))
+					GlobalVariables.GdAmountPointAccessorieSet = Convert.ToDouble(sAmountAcc.Replace(".", GsDecimalSeparator))
 					
-					GlobalVariables.GdDiffSave = dDiffKitTemp + dDiffAppTemp + dDiffAccTemp + dDiffWorkTopTemp
+					GlobalVariables.GdDiffSave = System.Math.Round(dDiffKitTemp + dDiffAppTemp + dDiffAccTemp + dDiffWorkTopTemp, 2)
 					GlobalVariables.GdDiffKitSave = dPriceKitSet
 					GlobalVariables.GdDiffWtpSave = dDiffWorkTop
 					GlobalVariables.GdDiffAppSave = dPriceAppSet
 					GlobalVariables.GdDiffAccSave = dPriceAccSet
 					
-					If dCodeGroup < iCountMinPrice Then
-						iCountMinPrice = dCodeGroup
-					End If
+					iCountMinPrice = dCodeGroup
 					
 					dDiffKit = dPriceKitSet
 					dDiffWorkTopWtp = dDiffWorkTop
@@ -321,17 +319,17 @@ Partial Module UsefulFunction
 					If dCodeGroup <= iCountMinPrice Then
 						iCountMinPrice = dCodeGroup
 						
-						GlobalVariables.GdAmountHTKitchenSet = Convert.ToDouble(sAmountHTKitchen.Replace(".", ","))
-						GlobalVariables.GdAmountHTWorkTopSet = Convert.ToDouble(sAmountHTWorkTop.Replace(".", ","))
-						GlobalVariables.GdAmountHTApplianceSet = Convert.ToDouble(sAmountHTAppliance.Replace(".", ","))
-						GlobalVariables.GdAmountHTAccessorieSet = Convert.ToDouble(sAmountHTAccessorie.Replace(".", ","))
+						GlobalVariables.GdAmountHTKitchenSet = Convert.ToDouble(sAmountHTKitchen.Replace(".", GsDecimalSeparator))
+						GlobalVariables.GdAmountHTWorkTopSet = Convert.ToDouble(sAmountHTWorkTop.Replace(".", GsDecimalSeparator))
+						GlobalVariables.GdAmountHTApplianceSet = Convert.ToDouble(sAmountHTAppliance.Replace(".", GsDecimalSeparator))
+						GlobalVariables.GdAmountHTAccessorieSet = Convert.ToDouble(sAmountHTAccessorie.Replace(".", GsDecimalSeparator))
 						
-						GlobalVariables.GdAmountPointKitchenSet = Convert.ToDouble(sAmountKitchen.Replace(".", ","))
-						GlobalVariables.GdAmountPointWorkTopSet = Convert.ToDouble(sPrice.Replace(".", ","))
-						GlobalVariables.GdAmountPointApplianceSet = Convert.ToDouble(sAmountApp.Replace(".", ","))
-						GlobalVariables.GdAmountPointAccessorieSet = Convert.ToDouble(sAmountAcc.Replace(".", ","))
+						GlobalVariables.GdAmountPointKitchenSet = Convert.ToDouble(sAmountKitchen.Replace(".", GsDecimalSeparator))
+						GlobalVariables.GdAmountPointWorkTopSet = Convert.ToDouble(sPrice.Replace(".", GsDecimalSeparator))
+						GlobalVariables.GdAmountPointApplianceSet = Convert.ToDouble(sAmountApp.Replace(".", GsDecimalSeparator))
+						GlobalVariables.GdAmountPointAccessorieSet = Convert.ToDouble(sAmountAcc.Replace(".", GsDecimalSeparator))
 						
-						GlobalVariables.GdDiffSave = dDiffKitTemp + dDiffAppTemp + dDiffAccTemp + dDiffWorkTopTemp
+						GlobalVariables.GdDiffSave = System.Math.Round(dDiffKitTemp + dDiffAppTemp + dDiffAccTemp + dDiffWorkTopTemp, 2)
 						GlobalVariables.GdDiffKitSave = dPriceKitSet
 						GlobalVariables.GdDiffWtpSave = dDiffWorkTop
 						GlobalVariables.GdDiffAppSave = dPriceAppSet

@@ -158,7 +158,7 @@ Module UsefulFunction
         End If
 
         'Conversion en decimal avec virgule
-        dblCoefAchat = Convert.ToDouble(GlobalVariables.GsCoefAKitchen.Replace(".", ","))
+        dblCoefAchat = Convert.ToDouble(GlobalVariables.GsCoefAKitchen.Replace(".", GsDecimalSeparator))
         If GlobalVariables.GbDebugCoefTVA Then
             MsgBox("Coef Achat Kitchen: " & GlobalVariables.GsCoefAKitchen & vbCrLf &
                    "Coef Calc: " & dblCoefAchat & vbCrLf &
@@ -171,8 +171,11 @@ Module UsefulFunction
     Public Function GetCoefANetAcc() As Double
         Dim dblCoefAchat As Double
 
+        If (GlobalVariables.GsCoefAAccessorie = "") Then                    'Si a vide => fix à 1
+            GlobalVariables.GsCoefAAccessorie = "1"                            'Remet fact à 1
+        End If
         'Conversion en decimal avec virgule
-        dblCoefAchat = Convert.ToDouble(GlobalVariables.GsCoefAAccessorie.Replace(".", ","))
+        dblCoefAchat = Convert.ToDouble(GlobalVariables.GsCoefAAccessorie.Replace(".", GsDecimalSeparator))
         If GlobalVariables.GbDebugCoefTVA Then
             MsgBox("Coef Achat Accessoire: " & GlobalVariables.GsCoefAAccessorie & vbCrLf &
                    "Coef Calc: " & dblCoefAchat & vbCrLf &
@@ -189,7 +192,7 @@ Module UsefulFunction
             GlobalVariables.GsCoefAAppliance = "1"                            'Remet fact à 1
         End If
         'Conversion en decimal avec virgule
-        dblCoefAchat = Convert.ToDouble(GlobalVariables.GsCoefAAppliance.Replace(".", ","))
+        dblCoefAchat = Convert.ToDouble(GlobalVariables.GsCoefAAppliance.Replace(".", GsDecimalSeparator))
         If GlobalVariables.GbDebugCoefTVA Then
             MsgBox("Coef Achat Electro: " & GlobalVariables.GsCoefAAppliance & vbCrLf &
                    "Coef Calc: " & dblCoefAchat & vbCrLf &

@@ -57,11 +57,11 @@ Partial Module UsefulFunction
             End If
             Exit Sub
         Else
-            ' Each point value has its dot swapped for a comma before the implicit
-            ' String-to-Double conversion, which follows the current culture's decimal separator.
-            dPointValueKit = GsPointValueKit.Replace(".", ",")
-            dPointValueAcc = GsPointValueAcc.Replace(".", ",")
-            dPointValueApp = GsPointValueApp.Replace(".", ",")
+            ' Each point value has its dot swapped for the current culture's decimal separator
+            ' before the implicit String-to-Double conversion.
+            dPointValueKit = GsPointValueKit.Replace(".", GsDecimalSeparator)
+            dPointValueAcc = GsPointValueAcc.Replace(".", GsDecimalSeparator)
+            dPointValueApp = GsPointValueApp.Replace(".", GsDecimalSeparator)
             ' A zero accessory or appliance point value falls back to the kitchen point value.
             If dPointValueAcc = 0 Then
                 dPointValueAcc = dPointValueKit
@@ -73,7 +73,7 @@ Partial Module UsefulFunction
             decSetPoint = Convert.ToDouble(sSetPrice)
             ' The set price in points is divided by the saved kitchen point value and rounded to a
             ' whole number, e.g. 5000 / 2.5 = 2000. A zero saved value gives Infinity.
-            decSetCvente = Math.Round(decSetPoint / GsPointValueKitSave.Replace(".", ","), 0)
+            decSetCvente = Math.Round(decSetPoint / GsPointValueKitSave.Replace(".", GsDecimalSeparator), 0)
             GfSGForm.Net_TBX.Text = Convert.ToString(Math.Round(decSetPoint, 2))
         End If
 
@@ -143,7 +143,7 @@ Partial Module UsefulFunction
         Dim RubriqueTotaux As String = ""
 
         If GLanguage = "FRA" Then
-            RubriqueMobilier = ""
+            RubriqueMobilier = "Meuble / P.d.T."
             RubriqueElectro = "Electroménager"
             RubriqueAccess = "Accessoires"
             RubriqueTotaux = "Totaux"
@@ -191,8 +191,6 @@ Partial Module UsefulFunction
         dAmountPointAccSet = Math.Round(GdAmountPointAccessorieSet * dPointValueAcc, 2)
         decAmountAccessorie = Math.Round(GdAccessoriePointSet * dPointValueAcc, 2)
 
-
-        VariationHT1 = decAmountAccessorie - dAmountPointAccSet
 
         'Heading Funiture
 
@@ -308,12 +306,18 @@ Partial Module UsefulFunction
 
         GdAccessoriesValueToSubstract = Math.Round(decAmountAccessorie * dCoefANetAcc, 2)
 
+        ' Element minus set, from the adjusted element amount. A set above the elements goes to
+        ' the unused column and leaves no surcharge.
+        VariationHT1 = decAmountAccessorie - dAmountPointAccSet
+        If VariationHT1 < 0 Then
+            VariationAccessoire = -VariationHT1
+            VariationHT1 = 0
+        End If
+
         GfForm.GDS_DGV.Item(3, 2).Value = Math.Round(VariationAccessoire * dCoefRemNet * decCvente, 2)
-        ' This row has no sign split, so a negative VariationHT1 goes into the surcharge column as
-        ' it is.
         GfForm.GDS_DGV.Item(4, 2).Value = Math.Round(VariationHT1 * dCoefRemNet * decCvente, 2)
 
-        GdSupplementAccessorie = Math.Round(CDbl(GfForm.GDS_DGV.Item(4, 2).Value) * dCoefRemNet, 2)
+        GdSupplementAccessorie = Math.Round(decAmountAccessorie * dCoefANetAcc - dAmountPointAccSet * dCoefRemNet, 2)
 
         'Total
         GfForm.GDS_DGV.Item(0, 3).Value = RubriqueTotaux

@@ -43,10 +43,8 @@ Partial Module UsefulFunction
 
         ReadDisplayCalculateSetting()
 
-        ' The decimal point is swapped for a comma before CDbl, so parsing relies on a culture
-        ' with a comma as the decimal separator. Under a dot-decimal culture the comma would be
-        ' read as a group separator.
-        Dim dBasePointValue As Double = CDbl(GsPointValueKit.Replace(".", ","))
+        ' The decimal point is swapped for the current culture's separator before CDbl.
+        Dim dBasePointValue As Double = CDbl(GsPointValueKit.Replace(".", GsDecimalSeparator))
 
         Dim dAmountPointKitchenSet, dAmountPointWorkTopSet, dAmountPointApplianceSet, dAmountPointAccessorieSet, dCountOtherKitchenHT, dSetPricePoint As Double
         Dim dKitchenPointSet, dWorkTopPointSet, dAppliancePointSet, dAccessoirePointSet As Double
@@ -54,10 +52,9 @@ Partial Module UsefulFunction
         Dim dNotUsedKitchen, dNotUsedAppliance, dNotUsedAccessorie, dNotUsedTotal, dOrderSupplemnt As Double
 
         Dim oGsPointValueAcc, oGsPointValueApp As Double
-        ' The String is converted implicitly to Double, so the same comma-decimal culture rule
-        ' applies.
-        oGsPointValueAcc = GsPointValueAcc.Replace(".", ",")
-        oGsPointValueApp = GsPointValueApp.Replace(".", ",")
+        ' The String is converted implicitly to Double after the same swap.
+        oGsPointValueAcc = GsPointValueAcc.Replace(".", GsDecimalSeparator)
+        oGsPointValueApp = GsPointValueApp.Replace(".", GsDecimalSeparator)
 
         ' A zero accessory or appliance point value falls back to the kitchen base point value.
         ' For example, "0" becomes the base value, say 2.5, so 400 points give 1000.
@@ -71,7 +68,7 @@ Partial Module UsefulFunction
         Dim dBaseSetPrice As Double = Convert.ToDouble(sSetPrice)
         ' The set price in points uses the saved kit point value, not the current one. For
         ' example, 5000 / 2.5 gives 2000 points.
-        dSetPricePoint = Math.Round(dBaseSetPrice / CDbl(GsPointValueKitSave.Replace(".", ",")), 0)
+        dSetPricePoint = Math.Round(dBaseSetPrice / CDbl(GsPointValueKitSave.Replace(".", GsDecimalSeparator)), 0)
 
         GfSGForm.Net_TBX.Text = Convert.ToString(Math.Round(dBaseSetPrice, 2))
 
@@ -155,12 +152,12 @@ Partial Module UsefulFunction
         sEstimate_TotalPurchasePrice_Accessory = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_AccessoryHead & "," & iRowIndex_AccessoryHead & ",2)")
 
         'Do Not truncate Sceen.Total
-        If Math.Abs(dKitchenPointSet - Convert.ToDouble(sEstimate_TotalPurchasePrice_Kitchen.Replace(".", ","))) < 1 Then
+        If Math.Abs(dKitchenPointSet - Convert.ToDouble(sEstimate_TotalPurchasePrice_Kitchen.Replace(".", GsDecimalSeparator))) < 1 Then
             ' When the computed kitchen scene value is within 1 of the scene's own heading total,
             ' the scene total is used instead. This stops point-conversion rounding from showing
             ' up as a small unused amount or supplement. For example, a computed 1234.56 against a
             ' scene value of "1234.9" uses 1234.9.
-            dKitchenPointSet = Convert.ToDouble(sEstimate_TotalPurchasePrice_Kitchen.Replace(".", ","))
+            dKitchenPointSet = Convert.ToDouble(sEstimate_TotalPurchasePrice_Kitchen.Replace(".", GsDecimalSeparator))
         End If
 
         GfForm.NGDS_DGV(ColNGDSKitScnValue, RowNGDSKitScnValue).Value = Math.Round(dKitchenPointSet * dCoefABrut * decCvente, 2)
@@ -343,7 +340,7 @@ Partial Module UsefulFunction
 
                 GfForm.SETELEMENT_TBX.Text = Math.Round(GfForm.NGDS_DGV(ColNGDSTotScnValue, RowNGDSTotScnValue).Value, 2)
                 GfForm.NSETDISCOUNT_TBX.Text = Math.Round(Convert.ToDouble(GfForm.USEDSETDISCOUNT_TBX.Text), 2)
-                GfForm.AMOUNTELEMENTSET_TBX.Text = GfForm.SETELEMENT_TBX.Text - GfForm.NSETDISCOUNT_TBX.Text
+                GfForm.AMOUNTELEMENTSET_TBX.Text = Math.Round(GfForm.SETELEMENT_TBX.Text - GfForm.NSETDISCOUNT_TBX.Text, 2)
                 GfForm.CORRESPONDINGAUX_TBX.Text = Math.Round(dCountOtherKitchenHT * dCoefABrut * decCvente, 2)
                 GfForm.NTOTALAMOUNTESTIMATE_TBX.Text = Math.Round(Convert.ToDouble(GfForm.AMOUNTELEMENTSET_TBX.Text) + Convert.ToDouble(GfForm.CORRESPONDINGAUX_TBX.Text), 2)
 

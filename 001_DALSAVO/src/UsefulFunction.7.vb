@@ -23,9 +23,8 @@ Partial Module UsefulFunction
         For iHeading = 1 To iNbOBj
             iObjectId = GlobalVariables.GoScene.HeadingGetObjectId(GiSessionId, 0, 0, iHeading)
             sResultat = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, OBJINFO_QUANTITY)
-            ' CDbl parses with the current culture, so a dot is turned into a comma to read values
-            ' under a comma-decimal culture.
-            iQuantity = CDbl(sResultat.Replace(".", ","))
+            ' CDbl parses with the current culture, so a dot is turned into its decimal separator.
+            iQuantity = CDbl(sResultat.Replace(".", GsDecimalSeparator))
             ' CInt rounds half to even, so a quantity of 2.5 is stored as 2. The array is indexed
             ' by object id, not by heading position.
             GlobalVariables.GiNbAddQte(iObjectId) = CInt(iQuantity)
@@ -160,10 +159,10 @@ Partial Module UsefulFunction
 
         i = 0
 
-        dPointValueKit = CDbl(GlobalVariables.GsPointValueKit.Replace(".", ","))
+        dPointValueKit = CDbl(GlobalVariables.GsPointValueKit.Replace(".", GsDecimalSeparator))
 
-        dPointValueAcc = CDbl(GlobalVariables.GsPointValueAcc.Replace(".", ","))
-        dPointValueApp = CDbl(GlobalVariables.GsPointValueApp.Replace(".", ","))
+        dPointValueAcc = CDbl(GlobalVariables.GsPointValueAcc.Replace(".", GsDecimalSeparator))
+        dPointValueApp = CDbl(GlobalVariables.GsPointValueApp.Replace(".", GsDecimalSeparator))
 
         ' One blank row is kept while filling, and each match adds one. The trailing row is
         ' removed after the loop, so with no match RowCount ends at 0.

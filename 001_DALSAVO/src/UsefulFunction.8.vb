@@ -62,11 +62,10 @@ Partial Module UsefulFunction
 
         iCnt = 0
 
-        ' The point is swapped for a comma before CDbl, which parses with the current culture. The
-        ' intended value comes out only where the comma is the decimal separator.
-        dP_VALUE_KIT = CDbl(GsPointValueKit.Replace(".", ","))
-        dP_VALUE_ACC = CDbl(GsPointValueAcc.Replace(".", ","))
-        dP_VALUE_APP = CDbl(GsPointValueApp.Replace(".", ","))
+        ' The point is swapped for the current culture's decimal separator before CDbl.
+        dP_VALUE_KIT = CDbl(GsPointValueKit.Replace(".", GsDecimalSeparator))
+        dP_VALUE_ACC = CDbl(GsPointValueAcc.Replace(".", GsDecimalSeparator))
+        dP_VALUE_APP = CDbl(GsPointValueApp.Replace(".", GsDecimalSeparator))
 
         ' The grid starts with one spare row. Each match adds a row and fills the one at iCnt, so
         ' the spare always stays last and is removed after the loop.
@@ -260,7 +259,7 @@ Partial Module UsefulFunction
                     ' as unused.
                     Dim dSumSupl As Double = -GdSupplKitchen - GdSupplWorkTop
 
-                    If dSumSupl > 0 And GdSupplKitchen <= 0 And GdSupplWorkTop <= 0 Then
+                    If dSumSupl >= 0 And GdSupplKitchen <= 0 And GdSupplWorkTop <= 0 Then
                         dWorkTopDiscountRed = Math.Abs(dSumSupl)
                         dSumSupl = 0
                     ElseIf dSumSupl > 0 And GdSupplKitchen <= 0 And GdSupplWorkTop > 0 Then

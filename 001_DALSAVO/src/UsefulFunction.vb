@@ -327,9 +327,9 @@ Partial Module UsefulFunction
 
             End Select
 
-            ' The test is a case-insensitive substring test using Like. For an unrecognised code
-            ' the supplier name is "", so the pattern becomes "**" and any object name matches.
-            If sCatNameObj.ToUpper Like ("*" & sRefSupplierName & "*").ToUpper Then
+            ' The test is a case-insensitive substring test using Like. An unrecognised code
+            ' leaves the supplier name "", and such an object never matches.
+            If sRefSupplierName <> "" AndAlso sCatNameObj.ToUpper Like ("*" & sRefSupplierName & "*").ToUpper Then
                 sSupplierId = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, OBJINFO_SUPPLIERID)
                 sPointValueKitchen = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, OBJINFO_POINTVALUE)
                 bBoolCheck = True

@@ -283,6 +283,7 @@ namespace ALVIMEX.SDKComponent
             string ids_backup = this.SelectionGetList();
             this.DeselecTallUnit();
             bool bRes = this.DeleteFromIdList(article_list.ToIds());
+            this.SelectionSetList(ids_backup);
 
             return bRes;
         }
@@ -317,8 +318,10 @@ namespace ALVIMEX.SDKComponent
                 return false;
             }
 
-            // The view mode is read before the bounds and written back afterwards.
+            // The current view mode is read and the requested one is set for the bounds. The
+            // current mode is written back afterwards.
             SceneEnum.ViewMode current_viewMode = this.ViewGetMode();
+            this.ViewSetMode(viewMode);
 
             string info = this.ViewGet2DBounds();
 
@@ -328,6 +331,7 @@ namespace ALVIMEX.SDKComponent
             // xmax, ymax. On a false result the ref arguments keep their incoming values.
             if (bnd_box.Length != 4)
             {
+                this.ViewSetMode(current_viewMode);
                 return false;
             }
 

@@ -231,7 +231,7 @@ namespace ALVIMEX.Plugin.Word
 
             if (!System.IO.File.Exists(templateFilename))
             {
-                templateFilename = templateFilename.Replace(".doc", ".docx");
+                templateFilename = System.IO.Path.ChangeExtension(templateFilename, ".docx");
             }
             
             if (!System.IO.File.Exists(templateFilename))
@@ -257,6 +257,7 @@ namespace ALVIMEX.Plugin.Word
             TextSelection[] multipleViewWallStringfoundEN     = subDoc.FindAll(new Regex(@"LoopOn(\s)?=(\s)?Walls"));
             TextSelection[] multipleViewObserverStringfound   = subDoc.FindAll(new Regex(@"BouclerSur(\s)?=(\s)?Observateur"));
             TextSelection[] multipleViewObserverStringfoundEn = subDoc.FindAll(new Regex(@"LoopOn(\s)?=(\s)?Observers"));
+            subDoc.Close();
 
             // When a wall loop is declared but there is no image generator or no wall list,
             // nothing is appended for this template.
@@ -329,14 +330,14 @@ namespace ALVIMEX.Plugin.Word
         }
         
         /// <summary>
-        /// Opens the document in read-only mode.
+        /// Opens the document in read-only mode. The format (.doc or .docx) is detected from the file.
         /// </summary>
         /// <param name="src">Chemin complet</param>
 
         private void CreateSubDocument(string src, out WordDocument subDoc)
         {
             subDoc = new WordDocument();
-            subDoc.OpenReadOnly(src, FormatType.Word2007);
+            subDoc.OpenReadOnly(src, FormatType.Automatic);
         }
 
         private void AppendSubDocument(ref WordDocument mainDoc, string bookmark, WordDocument subDoc)
@@ -631,7 +632,7 @@ namespace ALVIMEX.Plugin.Word
                                     // results are summed. The rounding follows the second
                                     // argument: ",2)" rounds to 2 decimals and ",1)" rounds to 1.
                                     string listOfHeading = Helper.Extract(key, arg, "{", "}");
-                                    keyToSearch = key.Replace(listOfHeading, "LoopOnHeadings");
+                                    keyToSearch = key.Replace("{" + listOfHeading + "}", "LoopOnHeadings");
                                     keyToSearch = keyToSearch.Replace("{", string.Empty);
                                     keyToSearch = keyToSearch.Replace("}", string.Empty);
                                     
@@ -853,9 +854,10 @@ namespace ALVIMEX.Plugin.Word
                 tempImageFilePath   = exportViewOptions.ImageFilePath;
                 
                 // When the view cannot be exported in the requested bitmap or vector form, the
-                // method returns before restoring the saved view mode.
+                // saved view mode is restored and the method returns.
                 if(SceneComponent.IsBitmapOrVectorial( InSituAppli.Scene.ViewGetMode() ) != exportViewOptions.IsBitmapOrVectorial)
                 {
+                    appli.Scene.ViewSetMode(vm);
                     return false;
                 }
                 
@@ -1046,17 +1048,6 @@ namespace ALVIMEX.Plugin.Word
                         Keyword2InfoDictionnary.Add("@Scène.NomObservateur()", ObserverName);
                         Keyword2InfoDictionnary.Add("@Scene.ObserverName()", ObserverName);
                     }
-
-                    if(exportViewOptions.ScaleFactorInverted != 1.0)
-                    {
-                        if(!Keyword2InfoDictionnary.ContainsKey("@Scène.Echelle()") &&
-                            !Keyword2InfoDictionnary.ContainsKey("@Scene.ViewScale()"))
-                        {
-                            string ScaleRatio = "1:" + exportViewOptions.ScaleFactorInverted.ToString();
-                            Keyword2InfoDictionnary.Add("@Scène.Echelle()", ScaleRatio);
-                            Keyword2InfoDictionnary.Add("@Scene.ViewScale()", ScaleRatio);
-                        }
-                    }
                 }
             }
 
@@ -1065,6 +1056,19 @@ namespace ALVIMEX.Plugin.Word
                 appendSuccessfull = AppendPicture(  strTempCompleteName, 
                                                     exportViewOptions,
                                                     newPara);
+
+                // The scale factor of a vector view is computed while the picture is appended, so
+                // the scale keywords are filled only after it.
+                if(exportViewOptions.ScaleFactorInverted != 1.0)
+                {
+                    if(!Keyword2InfoDictionnary.ContainsKey("@Scène.Echelle()") &&
+                        !Keyword2InfoDictionnary.ContainsKey("@Scene.ViewScale()"))
+                    {
+                        string ScaleRatio = "1:" + exportViewOptions.ScaleFactorInverted.ToString();
+                        Keyword2InfoDictionnary.Add("@Scène.Echelle()", ScaleRatio);
+                        Keyword2InfoDictionnary.Add("@Scene.ViewScale()", ScaleRatio);
+                    }
+                }
             }
 
             // Exported images are only queued here. They are deleted in CleanUp(), after the
@@ -1259,9 +1263,8 @@ namespace ALVIMEX.Plugin.Word
             // lorsqu'il n'y a pas deux lignes dans la table il faudrait ne jamais utiliser la premiere mais la 2de.
             WTable wordTableRef = section.Tables[wordTableKeyword.WordTableIndex] as WTable;
 
-            // When the chosen table has one row but it is the last table, WordTableIndex + 1 goes
-            // past the end of Tables.
-            if(section.Tables.Count > 1 && wordTableRef.Rows.Count == 1)
+            // A chosen table with one row is replaced by the next table, when there is one.
+            if(section.Tables.Count > wordTableKeyword.WordTableIndex + 1 && wordTableRef.Rows.Count == 1)
                 wordTableRef = section.Tables[wordTableKeyword.WordTableIndex + 1] as WTable;
             
             // rubrique doit etre le numero et non pas l index
@@ -1436,6 +1439,11 @@ namespace ALVIMEX.Plugin.Word
             // row 1 at the end of the table, and row 1 itself is later marked for removal.
             WTableRow sourceRowToClone   = wordTable.Rows[1];
             WTableRow rowReferenceClone  = sourceRowToClone.Clone();
+            // After the first article the reference row carries the removal marker. The clone
+            // must not keep it, or CleanUp would delete this row too.
+            if (rowReferenceClone.Cells.Count > 0 && rowReferenceClone.Cells[0].Paragraphs.Count > 0 &&
+                rowReferenceClone.Cells[0].Paragraphs[0].Text == "XXX Line  XXX")
+                rowReferenceClone.Cells[0].Paragraphs[0].Text = string.Empty;
             wordTable.Rows.Add(rowReferenceClone);
 
             if (article.ObjectId == 7)

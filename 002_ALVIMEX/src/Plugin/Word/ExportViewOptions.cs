@@ -209,10 +209,17 @@ namespace ALVIMEX.Plugin.Word
 				if (s.Contains('/'))
 				{
 					var values = s.Split('/');
-					if (values.Length == 2 && Convert.ToDouble(values[1]) != 0)
+					// A part that is not a number keeps the default scale.
+					try
 					{
-						FitToKnownScale = false;
-						Scale = Convert.ToDouble(values[0]) / Convert.ToDouble(values[1]);
+						if (values.Length == 2 && Convert.ToDouble(values[1]) != 0)
+						{
+							FitToKnownScale = false;
+							Scale = Convert.ToDouble(values[0]) / Convert.ToDouble(values[1]);
+						}
+					}
+					catch (Exception)
+					{
 					}
 				}
 				else

@@ -216,7 +216,7 @@ namespace ALVIMEX.Plugin.Word
         public string MoveFileToDocPlanDir(string pdfViewFileName, string pdfFilePath, string dotFilePath)
         {
             string folder = Path.GetDirectoryName(pdfFilePath);
-            string folderName = StringTools.Helper.SubStringAfterLast(folder, "\\", false);
+            string folderName = StringTools.Helper.SubStringAfterLast(TechnicalPlan.TechnicalPlanTransferDirectory, "\\", false);
             if (!folder.Contains(folderName))
             {
                 string ADocPath = Path.Combine(folder, folderName);
@@ -273,11 +273,12 @@ namespace ALVIMEX.Plugin.Word
                 else
                 {
                     // Callers normally start with time 0, which allows up to six recursive
-                    // attempts.
+                    // attempts, half a second apart.
                     if (time <= 5)
                     {
                         time = time + 1;
-                        MoveFileToPreviewDir(pdfFilePath, dotFilePath, time);
+                        System.Threading.Thread.Sleep(500);
+                        return MoveFileToPreviewDir(pdfFilePath, dotFilePath, time);
                     }
                     else
                     {
@@ -369,8 +370,10 @@ namespace ALVIMEX.Plugin.Word
         public static KeyValueConfigurationCollection keyValueConfigurationCollection;
         public static bool TechnicalPlanIsPrintButtonVisible = true;
         public static bool TechnicalPlanIsOpenFolderButtonVisible = true;
-        public static string TechnicalPlanPreviewDirectory = "$(SceneDir)\\Preview";
-        public static string TechnicalPlanTransferDirectory = "$(SceneDir)\\TechnicalPlan";
+        private const string DefaultPreviewDirectory = "$(SceneDir)\\Preview";
+        private const string DefaultTransferDirectory = "$(SceneDir)\\TechnicalPlan";
+        public static string TechnicalPlanPreviewDirectory = DefaultPreviewDirectory;
+        public static string TechnicalPlanTransferDirectory = DefaultTransferDirectory;
         public static string TechnicalPlanTemplateDocumentDirectory = "$(DocDir)\\DocTechnicalPlan";
         public static string TechnicalTopLayer = "Plan technique";
         public static string TechnicalElevationLayer = "Elévation technique";
@@ -529,6 +532,11 @@ namespace ALVIMEX.Plugin.Word
             _pluginWord.Config.SceneDocDir = Path.Combine(_pluginWord.CurrentAppli.ScenesDir, sceneFileName);
             _pluginWord.Config.BuiltDocDirPath = TechnicalPlanTemplateDocumentDirectory;
 
+            // The directories are static, so they go back to their placeholders before each scene
+            // is resolved.
+            TechnicalPlanPreviewDirectory = DefaultPreviewDirectory;
+            TechnicalPlanTransferDirectory = DefaultTransferDirectory;
+
             // Keys are matched with Contains, so a key that only includes one of these names as a
             // substring also triggers the read. The read itself always uses the exact key.
             foreach (string key in keyValueConfigurationCollection.AllKeys)
@@ -556,7 +564,7 @@ namespace ALVIMEX.Plugin.Word
                 {
                     if (TechnicalPlanPreviewDirectory.Contains("$(SceneDir)"))
                     {
-                        TechnicalPlanPreviewDirectory = TechnicalPlanTransferDirectory.Replace("$(SceneDir)", _pluginWord.Config.SceneDocDir);
+                        TechnicalPlanPreviewDirectory = TechnicalPlanPreviewDirectory.Replace("$(SceneDir)", _pluginWord.Config.SceneDocDir);
                     }
                 }
                 if (key.Contains("TechnicalPlanTransferDirectory"))
@@ -567,7 +575,7 @@ namespace ALVIMEX.Plugin.Word
                 else
                 {
                     // Once the placeholder has been replaced, the stored path no longer contains
-                    // it. On later calls this branch then leaves the path unchanged.
+                    // it. On later keys of this loop this branch then leaves the path unchanged.
                     if (TechnicalPlanTransferDirectory.Contains("$(SceneDir)"))
                     {
                         TechnicalPlanTransferDirectory = TechnicalPlanTransferDirectory.Replace("$(SceneDir)", _pluginWord.Config.SceneDocDir);
