@@ -81,6 +81,11 @@ Public Class HostTests
                    Dim result As Boolean
                    Assert.Equal("SC-SET2", Install.Entry("GetSetCode", result))
                    Assert.True(result)
+                   ' The same catalogue under a two-word brand of the accepted list.
+                   Host.SaveScene()
+                   File.WriteAllText(Install.ScenePath, File.ReadAllText(Install.ScenePath).Replace("=Schuller 2024", "=Studio Design 2024"))
+                   Host.LoadScene(Install.ScenePath)
+                   Assert.Equal("SC-SET2", Install.Entry("GetSetCode"))
                End Sub)
     End Sub
 

@@ -90,6 +90,25 @@ Public Class PricingWindowTests
     End Sub
 
     <Fact>
+    Public Sub ObjectOfAnUnknownSupplierIsLeftOutAndAMissingCoefficientCountsAsOne()
+        Ui.Run(Sub()
+                   Install.Start()
+                   Dim scene As New Scene()
+                   scene.ObjectSetInfo(0, 1, "Autre 2024", 1)
+                   scene.ObjectSetInfo(0, 1, "XXCU", 2)
+                   scene.ObjectSetInfo(0, 4, "", 197)
+                   Dim kitchenPoints As Double
+                   Install.OpenWindow(Sub(f)
+                                          kitchenPoints = GdKitchenPointSet
+                                          f.NCancel_BTN.PerformClick()
+                                      End Sub)
+                   ' Only object 2 (500 points) is Schuller furniture.
+                   Assert.Equal(500.0, kitchenPoints)
+                   Assert.Equal("1", GsCoefAAccessorie)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub OkWithProrataRepricesTheObjects()
         Ui.Run(Sub()
                    Install.Start()

@@ -13,14 +13,52 @@ Public Class RulesTests
                                           ' Scene: furniture 1500, appliances 400, accessories 100 points.
                                           For Each lines As String() In New String()() {
                                               New String() {"FAR_1;5;LAUX;1000;2100;400;100;0;0;0;0;0;68", "OTHER_1;6;LAUX;900;1500;400;100;0;0;0;0;0;68", "NEAR_1;5;LAUX;1400;1600;400;100;0;0;0;0;0;68"},
-                                              New String() {"DEAR_1;5;LAUX;1800;2000;400;100;0;0;0;0;0;68", "CHEAP_1;5;LAUX;1200;1000;400;100;0;0;0;0;0;68"}}
+                                              New String() {"DEAR_1;5;LAUX;1800;2000;400;100;0;0;0;0;0;68", "CHEAP_1;5;LAUX;1200;1000;400;100;0;0;0;0;0;68"},
+                                              New String() {"WORSE_1;5;LAUX;1000;1800;400;100;0;0;0;0;0;68", "BETTER_1;5;LAUX;1800;1600;400;100;0;0;0;0;0;68", "TIE_1;5;LAUX;1400;1400;400;100;0;0;0;0;0;68"}}
                                               GdDiffSave = 100000
                                               GetTheBestSetFromFile(lines, "5", "LAUX", 1, 0, 3, 1500, 4, 400, 5, 100, 6, 0, 7)
                                               best.Add(GsSetRef)
                                           Next
                                           f.NCancel_BTN.PerformClick()
                                       End Sub)
-                   Assert.Equal({"NEAR_1", "CHEAP_1"}, best)
+                   Assert.Equal({"NEAR_1", "CHEAP_1", "TIE_1"}, best)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NumbersWithADotAreReadWithTheCultureDecimalSeparator()
+        Ui.Run(Sub()
+                   Install.Start()
+                   Dim points As Double
+                   Install.OpenWindow(Sub(f)
+                                          Dim french As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                                          Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+                                          Try
+                                              GdDiffSave = 100000
+                                              GetTheBestSetFromFile({"DOT_1;5;LAUX;1400;1500.5;400;100;0;0;0;0;0;68"}, "5", "LAUX", 1, 0, 3, 1500, 4, 400, 5, 100, 6, 0, 7)
+                                              points = GdAmountPointKitchenSet
+                                          Finally
+                                              Threading.Thread.CurrentThread.CurrentCulture = french
+                                          End Try
+                                          f.NCancel_BTN.PerformClick()
+                                      End Sub)
+                   Assert.Equal(1500.5, points)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AccessorySetAboveTheSceneShowsUnusedDiscountAndNoSurcharge()
+        Ui.Run(Sub()
+                   Install.Start()
+                   Dim row As Object() = Nothing
+                   Install.OpenWindow(Sub(f)
+                                          ' The scene has 100 accessory points; this set covers 150.
+                                          GdAmountPointAccessorieSet = 150
+                                          DisplayValue(GiSessionId, GsSetRef, GsSetPrice, GdDiffSave, GetCoefABrut(), GetCoefANetAcc(), GetCoefANetApp(), GetCoefCVente())
+                                          row = {f.GDS_DGV.Item(3, 2).Value, f.GDS_DGV.Item(4, 2).Value, GdSupplementAccessorie}
+                                          f.NCancel_BTN.PerformClick()
+                                      End Sub)
+                   Assert.Equal(New Object() {50.0, 0.0, -50.0}, row)
                End Sub)
     End Sub
 

@@ -60,6 +60,8 @@ Public Class SettingsTests
     Public Sub TranslationEditorSavesATranslationThatTheWindowThenShows()
         Dim translations As String = Path.Combine(Install.Folder, "DALSAVO_Translate.csv")
         Dim shipped As String = File.ReadAllText(translations)
+        ' A last line with fewer fields than the others.
+        File.AppendAllText(translations, "Short_LAB;Court" & Environment.NewLine)
         Try
             Ui.Run(Sub()
                        Install.Start()
