@@ -444,8 +444,8 @@ Partial Module UsefulFunction
         ''''''''''''''''''''''''''
 
         Finally
-        bDisableEvents = GoScene.SceneSetEventMask(iSessionId, _
-                                                           SceneEnum.ObjectEventMask.All)
+            bDisableEvents = GoScene.SceneSetEventMask(iSessionId, _
+                                                               SceneEnum.ObjectEventMask.All)
         End Try
 
     End Sub
