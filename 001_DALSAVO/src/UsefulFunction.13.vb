@@ -275,9 +275,10 @@ Partial Module UsefulFunction
             ' deleted. In that case they work on the defaults and on whatever was read before the
             ' failure.
             Try
-                ' CDbl also parses with the current culture, after the same dot swap. Only the point and HT values that were blanked to "0" above are
-                ' protected. An empty kitchen, appliance or accessory point set, HT set or HT
-                ' amount makes CDbl throw, which shows message (2) and deletes the set.
+                ' CDbl also parses with the current culture, after the same dot swap. Only the
+                ' point and HT values that were blanked to "0" above are protected. An empty
+                ' kitchen, appliance or accessory point set, HT set or HT amount makes CDbl
+                ' throw, which shows message (2) and deletes the set.
                 GlobalVariables.GdKitchenPointSet = CDbl(valueGdKitchenPointSet.Replace(".", GsDecimalSeparator)) 'Point      
                 GlobalVariables.GdKitchenHTSet = CDbl(valueGdKitchenHTSet.Replace(".", GsDecimalSeparator)) 'HT      
                 GlobalVariables.GdWorkTopPointSet = CDbl(valueGdWorkTopPointSet.Replace(".", GsDecimalSeparator)) 'Point      

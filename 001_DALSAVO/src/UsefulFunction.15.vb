@@ -174,8 +174,8 @@ Partial Module UsefulFunction
                                 sInvoicePrice = oScene.ObjectGetInfo(iSessionId, iIdOHead, OBJINFO_PRICE)
 
                                 ' Stored prices may use a dot as separator. It is swapped for the
-                                ' culture's separator before CDbl, and the rounded Double goes back to a String
-                                ' through the current culture.
+                                ' culture's separator before CDbl, and the rounded Double goes back
+                                ' to a String through the current culture.
                                 sInvoicePrice = Math.Round(CDbl(sInvoicePrice.Replace(".", GsDecimalSeparator)), 2)
 
                                 ' Gives the item's share of the group. Continuing the example, an
