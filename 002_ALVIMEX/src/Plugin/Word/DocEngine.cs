@@ -1268,10 +1268,10 @@ namespace ALVIMEX.Plugin.Word
                 wordTableRef = section.Tables[wordTableKeyword.WordTableIndex + 1] as WTable;
             
             // rubrique doit etre le numero et non pas l index
-            int heading     = InSituAppli.Scene.HeadingGetObjectsNb( wordTableKeyword.HeadingIndex, wordTableKeyword.Facto );
+            int headingObjectCount = InSituAppli.Scene.HeadingGetObjectsNb( wordTableKeyword.HeadingIndex, wordTableKeyword.Facto );
             var tableAddRow = 0;
 
-            if (heading > 0)
+            if (headingObjectCount > 0)
             {
                 Article currentArticle  = null;
                 Article parentArticle   = null;
@@ -1282,7 +1282,7 @@ namespace ALVIMEX.Plugin.Word
                 // called as a supplier order.
                 var bIsSupplierOrder = CallParamData.IsSupplierOrder() || wordTableKeyword.Order;
 
-                for (int i = 0; i < heading; i++)
+                for (int i = 0; i < headingObjectCount; i++)
                 {
                     int objectId                = InSituAppli.Scene.HeadingGetObjectId( wordTableKeyword.HeadingIndex, wordTableKeyword.Facto, i );
                     int numberOfOccurrences     = InSituAppli.Scene.HeadingGetObjectOccurrencesNb( wordTableKeyword.HeadingIndex, wordTableKeyword.Facto, i );
@@ -1337,11 +1337,11 @@ namespace ALVIMEX.Plugin.Word
                         }
                     }
 
-                    bIsLastComponent = (i == (heading - 1));
+                    bIsLastComponent = (i == (headingObjectCount - 1));
                     // A child also counts as the last component of its group when the next article
                     // in the heading is a top-level article. This drives the bottom border of the
                     // group.
-                    if (currentArticle != null && i < (heading - 1) && parentArticle.HasParent())    //The current found article is not the last one
+                    if (currentArticle != null && i < (headingObjectCount - 1) && parentArticle.HasParent())    //The current found article is not the last one
                     {
                         var nextArticleId               = InSituAppli.Scene.HeadingGetObjectId(wordTableKeyword.HeadingIndex, wordTableKeyword.Facto, i + 1);
                         var nextArticle                 = new Article(InSituAppli, nextArticleId);
@@ -1372,8 +1372,8 @@ namespace ALVIMEX.Plugin.Word
                     {
                         foreach (var indirectLinkedArticle in indirectLinkedArticles)
                         {
-                            int hIndex            = InSituAppli.Scene.HeadingGetObjectsNb(indirectLinkedArticle.HeadingRank, wordTableKeyword.Facto);
-                            if (hIndex <= 0)
+                            int linkedHeadingObjectCount = InSituAppli.Scene.HeadingGetObjectsNb(indirectLinkedArticle.HeadingRank, wordTableKeyword.Facto);
+                            if (linkedHeadingObjectCount <= 0)
                                 continue;
 
                             // Links filed under a heading rank above 19 are left out of tables
@@ -1381,7 +1381,7 @@ namespace ALVIMEX.Plugin.Word
                             if (wordTableKeyword.HeadingIndex < 19 && indirectLinkedArticle.HeadingRank > 19)
                                 continue;
 
-                            for (int j = 0; j < hIndex; j++)
+                            for (int j = 0; j < linkedHeadingObjectCount; j++)
                             {
                                 int iObjID    = InSituAppli.Scene.HeadingGetObjectId(indirectLinkedArticle.HeadingRank, wordTableKeyword.Facto, j);
                                 if (iObjID != indirectLinkedArticle.ObjectId)
@@ -1550,10 +1550,10 @@ namespace ALVIMEX.Plugin.Word
             {
                 if(!article.GetChildren(string.Empty).IsEmpty())
                 {
-                    foreach (WTableCell rows in rowReferenceClone.Cells)
+                    foreach (WTableCell cell in rowReferenceClone.Cells)
                     {
-                        MakeThick(rows, 2, wordTableKeyword);
-                        MakeThin( rows, 3);
+                        MakeThick(cell, 2, wordTableKeyword);
+                        MakeThin( cell, 3);
                     }
                 }
             }
@@ -1562,11 +1562,11 @@ namespace ALVIMEX.Plugin.Word
             // thinned except on the last child, so the group keeps a closing line.
             if (article.HasParent() && currentParent != null && article.Parent.Equals(currentParent))
             {
-                foreach (WTableCell rows in rowReferenceClone.Cells)
+                foreach (WTableCell cell in rowReferenceClone.Cells)
                 {
-                    MakeThin(rows, 2);
+                    MakeThin(cell, 2);
                     if(!bIsLastComponent)
-                        MakeThin(rows, 3);
+                        MakeThin(cell, 3);
                 }
             }
 

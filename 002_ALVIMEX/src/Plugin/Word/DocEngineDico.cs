@@ -140,15 +140,15 @@ namespace ALVIMEX.Plugin.Word
                 if (WordAppli.Dico.InsertLine(entry, entry))
                 {
                     // Insert for all available languages
-                    foreach (String drLanguage in DocEngineConst.InSituLanguages)
+                    foreach (String language in DocEngineConst.InSituLanguages)
                     {
-                        String translatedText = TranslateWithInSituDico(insitu, entry, drLanguage);
+                        String translatedText = TranslateWithInSituDico(insitu, entry, language);
 
                         // Sets the string only if has been translated or if the current language is the application language
                         // We have already set the English value in the Ident/English columns of the new entry
-                        if ((translatedText != entry) || (drLanguage == refLanguage))
+                        if ((translatedText != entry) || (language == refLanguage))
                         {
-                            WordAppli.Dico.SetStringFromKey(entry, drLanguage, translatedText);
+                            WordAppli.Dico.SetStringFromKey(entry, language, translatedText);
                         }
                     }
                 }
@@ -192,10 +192,10 @@ namespace ALVIMEX.Plugin.Word
             // retrieve in the Word dico the string id of the scene string identifier
             else if (Ident2KeylanguageInSituDictionnary.ContainsKey(stringId))
             {
-                String ettm;
+                String inSituKey;
                 // The key is known to exist, so the lookup always succeeds here.
-                Ident2KeylanguageInSituDictionnary.TryGetValue(stringId, out ettm);
-                return insitu.Dico.GetStringFromKey(ettm, currentLanguage);
+                Ident2KeylanguageInSituDictionnary.TryGetValue(stringId, out inSituKey);
+                return insitu.Dico.GetStringFromKey(inSituKey, currentLanguage);
             }
             else
             {

@@ -179,11 +179,11 @@ namespace ALVIMEX.Plugin.Word
 
 			// The matched keyword is the name that comes before the parenthesised parameters. An
 			// empty result means the input is not an export keyword.
-			string openParenthesis = ExportViewOptions.ExportImageOrExportView (input);
-			if (string.IsNullOrEmpty (openParenthesis))
+			string exportKeyword = ExportViewOptions.ExportImageOrExportView (input);
+			if (string.IsNullOrEmpty (exportKeyword))
 				return;
 
-			var dictionary = Helper.ExtractFormatedParameters (input, openParenthesis, "(", ")");
+			var dictionary = Helper.ExtractFormatedParameters (input, exportKeyword, "(", ")");
 			if (dictionary == null)
 				return;
 
