@@ -244,7 +244,7 @@ namespace ALVIMEX.SDKComponent
 
         #region Methods
 
-        public bool DeselecTallUnit()
+        public bool DeselectAll()
         {
             return this.SelectionSetList(string.Empty);
         }
@@ -281,7 +281,7 @@ namespace ALVIMEX.SDKComponent
             }
 
             string ids_backup = this.SelectionGetList();
-            this.DeselecTallUnit();
+            this.DeselectAll();
             bool bRes = this.DeleteFromIdList(article_list.ToIds());
             this.SelectionSetList(ids_backup);
 
@@ -294,7 +294,7 @@ namespace ALVIMEX.SDKComponent
             // EditDelete runs only if the given ids could be selected. The saved selection is then
             // set back. The result is true whether or not anything was deleted.
             string backup = this.SelectionGetList();
-            this.DeselecTallUnit();
+            this.DeselectAll();
 
             if (this.SelectionSetList(ids))
             {

@@ -1747,7 +1747,7 @@ namespace ALVIMEX.Plugin.Word
             // Only keys listed in PriceToFind are reformatted, and only when the value carries no
             // removal marker. A value that does not parse becomes 0 and is printed with the
             // current culture's N format, for example "1234.5" becomes "1,234.50".
-            if (IsInvalidString(value) &&
+            if (HasNoRemovalMarker(value) &&
                 DocEngineConst.PriceToFind.Any(x => key.Contains(x)))
             {
                 double tempValue;
@@ -1762,7 +1762,7 @@ namespace ALVIMEX.Plugin.Word
         /// </summary>
         /// <param name="testString">String</param>
         /// <returns></returns>
-        private bool IsInvalidString(string testString)
+        private bool HasNoRemovalMarker(string testString)
         {
             return (!testString.Contains("XXX Line  XXX")
                 && !testString.Contains("XXX Paragraph XXX"));
