@@ -1586,7 +1586,7 @@ namespace ALVIMEX.Plugin.Word
                 // would leave it invisible.
                 if (cell.CellFormat.Borders.Top.LineWidth != 0)
                 {
-                    cell.CellFormat.Borders.Top.LineWidth = cell.CellFormat.Borders.Top.LineWidth * 2;
+                    cell.CellFormat.Borders.Top.LineWidth = cell.CellFormat.Borders.Top.LineWidth * DocEngineConst.BorderLineThickerCoeff;
                 }
                 else
                 {
@@ -1602,7 +1602,7 @@ namespace ALVIMEX.Plugin.Word
                     // it is set to 2. A zero bottom border is never changed.
                     if (cell.CellFormat.Borders.Top.LineWidth != 0)
                     {
-                        cell.CellFormat.Borders.Bottom.LineWidth = cell.CellFormat.Borders.Bottom.LineWidth * 2;
+                        cell.CellFormat.Borders.Bottom.LineWidth = cell.CellFormat.Borders.Bottom.LineWidth * DocEngineConst.BorderLineThickerCoeff;
                     }
                     else
                     {
@@ -1620,7 +1620,7 @@ namespace ALVIMEX.Plugin.Word
                 {
                     if (cell.CellFormat.Borders.Top.LineWidth != 0)
                     {
-                        cell.CellFormat.Borders.Top.LineWidth *= 0.5F;
+                        cell.CellFormat.Borders.Top.LineWidth *= DocEngineConst.BorderLineThinnerCoeff;
                     }
                     else
                     {
@@ -1639,7 +1639,7 @@ namespace ALVIMEX.Plugin.Word
                 {
                     if (cell.CellFormat.Borders.Top.LineWidth != 0)
                     {
-                        cell.CellFormat.Borders.Bottom.LineWidth *= 0.5F;
+                        cell.CellFormat.Borders.Bottom.LineWidth *= DocEngineConst.BorderLineThinnerCoeff;
                     }
                     else 
                     {
