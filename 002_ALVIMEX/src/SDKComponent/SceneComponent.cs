@@ -71,8 +71,7 @@ namespace ALVIMEX.SDKComponent
         /// </summary>
         private DateTime GetDateTimeFromSeconds(long seconds)
         {
-            DateTime tmpDateTime = new DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Local);
-            return tmpDateTime.AddSeconds(seconds);
+            return new DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Local).AddSeconds(seconds);
         }
 
         #endregion

@@ -1533,8 +1533,7 @@ namespace ALVIMEX.Plugin.Word
                                 value = "XXX Paragraph XXX";
                             }
 
-                            string val2 = WindowsNumberFormatInfo(paragraphKeyword, value);
-                            paragraph.Text = val2;
+                            paragraph.Text = WindowsNumberFormatInfo(paragraphKeyword, value);
                         }
                     }
                     else
@@ -1662,7 +1661,7 @@ namespace ALVIMEX.Plugin.Word
             float g     = c1.G * factor > 255 ? 255 : c1.G * factor;
             float b     = c1.B * factor > 255 ? 255 : c1.B * factor;
 
-            return Color.FromArgb((int)(c1.A), (int)(r), (int)(g), (int)(b));
+            return Color.FromArgb(c1.A, (int)(r), (int)(g), (int)(b));
         }
 
         private void ThinLine(ref float LineWidth)
