@@ -7,12 +7,12 @@ namespace ALVIMEX.InSitu.Ini
 		/// <summary>
 		/// Section name for catalog, scene and document folders.
 		/// </summary>
-		public static string SectioInSitu = "InSitu";
+		public static string SectionInSitu = "InSitu";
 
 		/// <summary>
 		/// Section name used only for AlkDir.
 		/// </summary>
-		public static string SectioInSituCad = "InSituCad";
+		public static string SectionInSituCad = "InSituCad";
 
 		public static string SectionDicoTools = "DicoTools";
 

@@ -30,27 +30,27 @@ namespace ALVIMEX.InSitu.Ini
 
 		public static string AlkDir(IniFile spaceIni)
 		{
-			return spaceIni.GetStringValue(Const.SectioInSituCad, Const.KeyAlkDir);
+			return spaceIni.GetStringValue(Const.SectionInSituCad, Const.KeyAlkDir);
 		}
 
 		public static string CatalogDir(IniFile spaceIni)
 		{
-			return spaceIni.GetStringValue(Const.SectioInSitu, Const.KeyCatalogsDir);
+			return spaceIni.GetStringValue(Const.SectionInSitu, Const.KeyCatalogsDir);
 		}
 
 		public static string ScenesDir(IniFile spaceIni)
 		{
-			return spaceIni.GetStringValue(Const.SectioInSitu, Const.KeyScenesDir);
+			return spaceIni.GetStringValue(Const.SectionInSitu, Const.KeyScenesDir);
 		}
 
 		public static string DocDir(IniFile spaceIni)
 		{
-			return spaceIni.GetStringValue(Const.SectioInSitu, Const.KeyDocDir);
+			return spaceIni.GetStringValue(Const.SectionInSitu, Const.KeyDocDir);
 		}
 
 		public static string DocDirMulti(IniFile spaceIni)
 		{
-			return spaceIni.GetStringValue(Const.SectioInSitu, Const.KeyDocDirMulti);
+			return spaceIni.GetStringValue(Const.SectionInSitu, Const.KeyDocDirMulti);
 		}
 	}
 }

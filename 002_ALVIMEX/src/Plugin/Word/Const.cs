@@ -101,11 +101,11 @@ namespace ALVIMEX.Plugin.Word
 		/// <summary>
 		/// Quantitty keyword
 		/// </summary>
-		public const string QuantitytKeyword_fra = "Quantité";
+		public const string QuantityKeyword_fra = "Quantité";
 		/// <summary>
 		/// Quantitty keyword
 		/// </summary>
-		public const string QuantitytKeyword_eng = "Quantity";
+		public const string QuantityKeyword_eng = "Quantity";
 
 		/// <summary>
 		/// The language code.

@@ -46,8 +46,8 @@ namespace ALVIMEX.Plugin.Word
 
         public const string ExportKeyword = ".Export";
 
-        public const string QuantitytKeyword_fra = "Quantité";
-        public const string QuantitytKeyword_eng = "Quantity";
+        public const string QuantityKeyword_fra = "Quantité";
+        public const string QuantityKeyword_eng = "Quantity";
 
         //GAP1066
         public const string WordDicoKeyLangageCode = "Ident";

@@ -588,7 +588,7 @@ namespace ALVIMEX.Plugin.Word
             // Reads the document directory from the host's space ini file. This value replaces
             // $(DocDir) in the template path.
             IniFile iniSpace = new IniFile(Path.Combine(_pluginWord.CurrentAppli.SpaceIniFilePath));
-            return iniSpace.GetStringValue(ALVIMEX.InSitu.Ini.Const.SectioInSitu, ALVIMEX.InSitu.Ini.Const.KeyDocDir);
+            return iniSpace.GetStringValue(ALVIMEX.InSitu.Ini.Const.SectionInSitu, ALVIMEX.InSitu.Ini.Const.KeyDocDir);
         }
         /// <summary>
         /// Order matters. The form must exist, InitializeAll must have run, and the directories

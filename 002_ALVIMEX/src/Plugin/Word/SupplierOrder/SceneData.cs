@@ -123,7 +123,7 @@ namespace ALVIMEX.Plugin.Word.SupplierOrder
         /// <summary>
         /// Background colour is given as "R,G,B" text with each component from 0 to 255.
         /// </summary>
-        public const string BackGroungColor = "255,255,255"; // White
+        public const string BackgroundColor = "255,255,255"; // White
         public const bool Transparent = true;
         /// <summary>
         /// JPEG quality is on the 0 to 100 scale, so 100 is the highest setting.
