@@ -1269,7 +1269,7 @@ namespace ALVIMEX.Plugin.Word
             
             // rubrique doit etre le numero et non pas l index
             int headingObjectCount = InSituAppli.Scene.HeadingGetObjectsNb( wordTableKeyword.HeadingIndex, wordTableKeyword.Facto );
-            var tableAddRow = 0;
+            var addedRowCount = 0;
 
             if (headingObjectCount > 0)
             {
@@ -1365,7 +1365,7 @@ namespace ALVIMEX.Plugin.Word
                                                     objectQuantity, 
                                                     bIsLastComponent);
                     if (wasItAdded)
-                        tableAddRow++;
+                        addedRowCount++;
                     
                     //Insertion des liens indirects aprés le parent
                     if (!indirectLinkedArticles.IsEmpty())
@@ -1392,7 +1392,7 @@ namespace ALVIMEX.Plugin.Word
                                 // iteration.
                                 objectQuantity = InSituAppli.Scene.HeadingGetObjectQuantity(indirectLinkedArticle.HeadingRank, wordTableKeyword.Facto, j);
 
-                                bool wasItAdded1 = TableAddRow(  ref document, 
+                                bool wasLinkAdded = TableAddRow(  ref document, 
                                                                                 wordTableKeyword, 
                                                                                 wordTableRef, 
                                                                                 currentArticle, 
@@ -1400,10 +1400,10 @@ namespace ALVIMEX.Plugin.Word
                                                                                 objectQuantity, 
                                                                                 bIsLastComponent);
 
-                                if (wasItAdded1)
+                                if (wasLinkAdded)
                                 {
                                     _linkedArticlesToAvoid.Add(indirectLinkedArticle);
-                                    tableAddRow++;
+                                    addedRowCount++;
                                 }
                             }
                         }
@@ -1413,12 +1413,12 @@ namespace ALVIMEX.Plugin.Word
             }
             // If no row was produced, the whole template table is emptied. This leaves no header
             // and no reference row behind.
-            if (tableAddRow == 0)
+            if (addedRowCount == 0)
             {
                 wordTableRef.ChildEntities.Clear();
             }
 
-            return tableAddRow > 0;
+            return addedRowCount > 0;
         }
 
         public bool TableAddRow(ref WordDocument document, KeywordTable wordTableKeyword, 
