@@ -99,11 +99,11 @@ namespace ALVIMEX.Plugin.Word
 		public const string ExportKeyword = ".Export";
 
 		/// <summary>
-		/// Quantitty keyword
+		/// Quantity keyword
 		/// </summary>
 		public const string QuantityKeyword_fra = "Quantité";
 		/// <summary>
-		/// Quantitty keyword
+		/// Quantity keyword
 		/// </summary>
 		public const string QuantityKeyword_eng = "Quantity";
 
