@@ -65,16 +65,16 @@ Partial Module UsefulFunction
     ''' <summary>
     ''' Enable the WT set check box and set the row number of the NGDS grid
     ''' </summary>
-    Public Sub NEnableWTSetAndRowNumberNGDS(bBool As Boolean, iNb As Integer)
+    Public Sub NEnableWTSetAndRowNumberNGDS(bEnable As Boolean, iRowCount As Integer)
 
         With GlobalVariables.GfForm
             ' Any exception is swallowed, and the assignments after the failing one are skipped.
             ' For example, if the checkbox throws, the grid row count is not set.
             Try
-                .WTSet_CHB.Enabled = bBool
-                .WTSet_CHB.Checked = bBool
-                .WTSet_CHB.Visible = bBool
-                .NGDS_DGV.RowCount = iNb
+                .WTSet_CHB.Enabled = bEnable
+                .WTSet_CHB.Checked = bEnable
+                .WTSet_CHB.Visible = bEnable
+                .NGDS_DGV.RowCount = iRowCount
             Catch ex As Exception
 
             End Try
@@ -127,10 +127,8 @@ Partial Module UsefulFunction
     ''' Retrieve the supplier id according to the supplier name
     ''' </summary>
     Public Function RetrieveTheSupplierIdPerName(Name As String) As String
-        Dim sSupplier As String
         Dim arr() As String
-        sSupplier = Name
-        arr = sSupplier.Split("_"c)
+        arr = Name.Split("_"c)
 
 
         If arr.Length >= 0 Then
@@ -217,22 +215,19 @@ Partial Module UsefulFunction
 
         Dim bBoolCheck As Boolean = False
         Dim iObjectId As Integer = 0
-        Const iObjectFalse = 0, iObjectTrue = 1
         Const iObjectVirtualBlock = 8
         Dim sVirtualBlockObj As String = ""
-        Const iBool = 1
-        Dim type As String = ""
 
         ' Object indexes are 1-based. If iNbObj is zero or negative, the loop does not run and the
         ' function returns False.
-        For iInd As Integer = iObjectTrue To iNbObj
+        For iInd As Integer = 1 To iNbObj
 
-            iObjectId = GlobalVariables.GoScene.HeadingGetObjectId(GiSessionId, iObjectFalse, iObjectFalse, iInd)
+            iObjectId = GlobalVariables.GoScene.HeadingGetObjectId(GiSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED, iInd)
 
             ' Name 
-            sCatNameObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, iBool)
+            sCatNameObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, OBJINFO_CATALOGNAME)
             ' Code 
-            sCatCodeObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, 2)
+            sCatCodeObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, OBJINFO_CATALOGCODE)
             ' Heading 
             sCatHeadingObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, OBJINFO_HEADINGRANK)
             ' Virtual block 
