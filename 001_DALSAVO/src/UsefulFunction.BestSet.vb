@@ -7,16 +7,16 @@ Partial Module UsefulFunction
 	
 	Function ObjectsBelongToGoodCatalog(ByVal GiSessionId As Integer, ByVal iObjId As Integer) As Boolean
 		
-		Dim iObjCatsup As String
+		Dim sObjRef As String
 		Dim sNameObj As String
 		Dim sTabcatNameObjList() As String
 		Dim sRefTemp As String
 		Dim sData As String
 		
-		iObjCatsup = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, 8)
-		' Split always yields at least one element, so index 0 exists even for an empty catalogue
+		sObjRef = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_REF)
+		' Split always yields at least one element, so index 0 exists even for an empty reference
 		' string.
-		sTabcatNameObjList = Split(iObjCatsup, "_")
+		sTabcatNameObjList = Split(sObjRef, "_")
 		sTabcatNameObjList(0) = Replace(sTabcatNameObjList(0), " ", "")
 		sTabcatNameObjList(0) = Replace(sTabcatNameObjList(0), "-", "")
 		sTabcatNameObjList(0) = Replace(sTabcatNameObjList(0), ".", "")
@@ -31,9 +31,9 @@ Partial Module UsefulFunction
 		End If
 		
 		For Each sData In GlobalVariables.GsCSVtextFile
-			sRefTemp = GetStringFromListPosition(sData, 12)
+			sRefTemp = GetStringFromListPosition(sData, CSV_COL_REF_UNCOMPENSABLE)
 			
-			' The object is rejected only when its cleaned catalogue prefix equals column 12 of
+			' The object is rejected only when its cleaned reference prefix equals column 12 of
 			' some CSV line. Every other object returns True, even when no heading branch below
 			' matches.
 			If sRefTemp = sTabcatNameObjList(0) Then
@@ -41,17 +41,17 @@ Partial Module UsefulFunction
 			End If
 		Next 
 		
-		sNameObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, 1)
+		sNameObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_CATALOGNAME)
 		
 		'Heading Rank for kitchen, appliance and accessorie
 		sCatHeadingObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_HEADINGRANK)
 		
 		'Set the the kitchen reference and price set of kitchen
-		If (sCatHeadingObj = "0" Or sCatHeadingObj = "1" Or sCatHeadingObj = "2" Or sCatHeadingObj = "3") And sNameObj.ToUpper Like ("*" & sRefSupplierKitName & "*").ToUpper Then
+		If (sCatHeadingObj = HEADINGRANK_KITCHEN_0 Or sCatHeadingObj = HEADINGRANK_KITCHEN_1 Or sCatHeadingObj = HEADINGRANK_KITCHEN_2 Or sCatHeadingObj = HEADINGRANK_KITCHEN_3) And sNameObj.ToUpper Like ("*" & sRefSupplierKitName & "*").ToUpper Then
 			GlobalVariables.GsCatNameSet = sCatNameObj
 			
 			'Set File name of kitchen to variable
-			GlobalVariables.GsCatFileName = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, 0)
+			GlobalVariables.GsCatFileName = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_CATALOGFILENAME)
 			
 			' The set values below are read after this call, so they take whatever totals it
 			' leaves.
@@ -84,7 +84,7 @@ Partial Module UsefulFunction
 			GlobalVariables.GListOfIdObj.Add(iObjId)
 			
 			'Set the the kitchen reference and price set of appliance
-		ElseIf sCatHeadingObj = "4" And sNameObj.ToUpper Like ("*" & sRefSupplierAppName & "*").ToUpper Then
+		ElseIf sCatHeadingObj = HEADINGRANK_APPLIANCE And sNameObj.ToUpper Like ("*" & sRefSupplierAppName & "*").ToUpper Then
 			
 			ValueOfTotalAppliancePoints(iObjId)
 			
@@ -92,7 +92,7 @@ Partial Module UsefulFunction
 			GlobalVariables.GdAppliancePointSet = GlobalVariables.GdCountAppliancePoint
 			GlobalVariables.GdApplianceHTSet = GlobalVariables.GdCountApplianceHT
 			
-			GlobalVariables.GsApplianceHeading = "4"
+			GlobalVariables.GsApplianceHeading = HEADINGRANK_APPLIANCE
 			
 			'Set purchase Coefficient for appliance
 			If GlobalVariables.GbAApp = False Then
@@ -112,7 +112,7 @@ Partial Module UsefulFunction
 			bAppliance = True
 			
 			'Set the the kitchen reference and price set of accessorie
-		ElseIf sCatHeadingObj = "6" And sNameObj.ToUpper Like ("*" & sRefSupplierAccName & "*").ToUpper Then
+		ElseIf sCatHeadingObj = HEADINGRANK_ACCESSORIE And sNameObj.ToUpper Like ("*" & sRefSupplierAccName & "*").ToUpper Then
 			
 			ValueOfTotalAccessoriePoints(iObjId)
 			
@@ -120,7 +120,7 @@ Partial Module UsefulFunction
 			GlobalVariables.GdAccessoriePointSet = GlobalVariables.GdCountAccessoriePoint
 			GlobalVariables.GdAccessorieHTSet = GlobalVariables.GdCountAccessorieHT
 			
-			GlobalVariables.GsAccessorieHeading = "6"
+			GlobalVariables.GsAccessorieHeading = HEADINGRANK_ACCESSORIE
 			
 			'Set purchase Coefficient for accessorie
 			If GlobalVariables.GbAAcc = False Then
