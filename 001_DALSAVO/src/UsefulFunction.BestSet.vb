@@ -155,13 +155,13 @@ Partial Module UsefulFunction
 		
 		'Verification to have the gas set
 		If GlobalVariables.GdCountAppliancePoint < 30 Then
-			If GetStringFromListPosition(sLineData, 5) <> "0" Then
+			If GetStringFromListPosition(sLineData, CSV_COL_APPLIANCE_POINT_SET) <> "0" Then
 				bResultFonc = True
 			End If
 		Else
 			
 			'Verification to have the elect set
-			If GetStringFromListPosition(sLineData, 5) = "0" Then
+			If GetStringFromListPosition(sLineData, CSV_COL_APPLIANCE_POINT_SET) = "0" Then
 				bResultFonc = True
 			End If
 		End If
@@ -172,11 +172,11 @@ Partial Module UsefulFunction
 	
 	'To set the best price and reference set
 	
-	Public Sub GetTheBestSetFromFile(ByVal sInputFile() As String, ByVal sModelGroup As String, ByVal sCodeGroup As String, ByVal iItemPos As Integer, ByVal iColPos As Integer, ByVal iColPos2 As Integer, ByVal dPointKitchen As Double, ByVal iColTotPointKitchen As Integer, ByVal dPointAppliance As Double, ByVal iColTotPointAppliance As Integer, ByVal dPointAccessorie As Double, ByVal iColTotPointAccessorie As Integer, ByVal dPointWorkTop As Double, ByVal iColTotPointWorkTop As Integer)
+	Public Sub GetTheBestSetFromFile(ByVal sInputFile() As String, ByVal sModelGroup As String, ByVal sCodeGroup As String, ByVal iItemPos As Integer, ByVal iColSetRef As Integer, ByVal iColSetPrice As Integer, ByVal dPointKitchen As Double, ByVal iColTotPointKitchen As Integer, ByVal dPointAppliance As Double, ByVal iColTotPointAppliance As Integer, ByVal dPointAccessorie As Double, ByVal iColTotPointAccessorie As Integer, ByVal dPointWorkTop As Double, ByVal iColTotPointWorkTop As Integer)
 		
 		Dim sData As String
 		Dim sReference As String
-		Dim sPrice As String
+		Dim sAmountWorkTop As String
 		Dim sAmountKitchen As String
 		Dim dDiffTemp As Double
 		Dim dDiffKitTemp As Double
@@ -185,7 +185,7 @@ Partial Module UsefulFunction
 		Dim dDiffWorkTopTemp As Double
 		Dim dDiffWorkTop As Double
 		Dim sRefGroup As String
-		Dim iCountMinPrice As Double
+		Dim dMinCodeGroup As Double
 		Dim dCodeGroup As Double
 		Dim dPriceKitSet As Double
 		Dim dPriceAppSet As Double
@@ -214,7 +214,7 @@ Partial Module UsefulFunction
 		dDiffTemp = 0
 		' Local to each call, so the tie-break minimum restarts with every file scan. It holds the
 		' code of the line saved last during this call.
-		iCountMinPrice = 100000
+		dMinCodeGroup = 100000
 		dCodeGroup = 0
 		dTotReelDiff = 0
 		
@@ -227,13 +227,13 @@ Partial Module UsefulFunction
 			' quoted code never matches.
 			If sRefGroup = sModelGroup And sReference = sCodeGroup Then
 				sAmountKitchen = GetStringFromListPosition(sData, iColTotPointKitchen)
-				sPrice = GetStringFromListPosition(sData, iColTotPointWorkTop)
+				sAmountWorkTop = GetStringFromListPosition(sData, iColTotPointWorkTop)
 				
 				If GlobalVariables.GfForm.WTSet_CHB.CheckState = CheckState.Unchecked Then
 					dDiffKitTemp = System.Math.Abs(Convert.ToDouble(sAmountKitchen.Replace(".", GsDecimalSeparator)) - dPointKitchen)
 					dPriceKitSet = Convert.ToDouble(sAmountKitchen.Replace(".", GsDecimalSeparator)) - dPointKitchen
 					
-					sPrice = "0"
+					sAmountWorkTop = "0"
 					dDiffWorkTop = 0
 					dDiffWorkTopTemp = 0
 				ElseIf GlobalVariables.GfForm.WTSet_CHB.CheckState = CheckState.Checked Then
@@ -244,9 +244,8 @@ Partial Module UsefulFunction
 					dDiffKitTemp = System.Math.Abs(Convert.ToDouble(sAmountKitchen.Replace(".", GsDecimalSeparator)) - System.Math.Abs(dPointKitchen - dPointWorkTop))
 					dPriceKitSet = Convert.ToDouble(sAmountKitchen.Replace(".", GsDecimalSeparator)) - (dPointKitchen - dPointWorkTop)
 					
-					sPrice = sPrice
-					dDiffWorkTop = Convert.ToDouble(sPrice.Replace(".", GsDecimalSeparator)) - dPointWorkTop
-					dDiffWorkTopTemp = System.Math.Abs(Convert.ToDouble(sPrice.Replace(".", GsDecimalSeparator)) - dPointWorkTop)
+					dDiffWorkTop = Convert.ToDouble(sAmountWorkTop.Replace(".", GsDecimalSeparator)) - dPointWorkTop
+					dDiffWorkTopTemp = System.Math.Abs(Convert.ToDouble(sAmountWorkTop.Replace(".", GsDecimalSeparator)) - dPointWorkTop)
 				End If
 				
 				Dim sAmountApp As String
@@ -260,12 +259,12 @@ Partial Module UsefulFunction
 				sAmountApp = GetStringFromListPosition(sData, iColTotPointAppliance)
 				sAmountAcc = GetStringFromListPosition(sData, iColTotPointAccessorie)
 				
-				sAmountHTKitchen = GetStringFromListPosition(sData, 8)
+				sAmountHTKitchen = GetStringFromListPosition(sData, CSV_COL_KITCHEN_PRICE_SET)
 				sAmountHTWorkTop = GetStringFromListPosition(sData, CSV_COL_WORKTOP_PRICE_SET)
-				sAmountHTAppliance = GetStringFromListPosition(sData, 9)
-				sAmountHTAccessorie = GetStringFromListPosition(sData, 10)
+				sAmountHTAppliance = GetStringFromListPosition(sData, CSV_COL_APPLIANCE_PRICE_SET)
+				sAmountHTAccessorie = GetStringFromListPosition(sData, CSV_COL_ACCESSORIE_PRICE_SET)
 				
-				sGroupCode = GetStringFromListPosition(sData, 3)
+				sGroupCode = GetStringFromListPosition(sData, CSV_COL_PRICE_SET)
 				
 				dPriceAppSet = Convert.ToDouble(sAmountApp.Replace(".", GsDecimalSeparator)) - dPointAppliance
 				dPriceAccSet = Convert.ToDouble(sAmountAcc.Replace(".", GsDecimalSeparator)) - dPointAccessorie
@@ -288,7 +287,7 @@ Partial Module UsefulFunction
 					GlobalVariables.GdAmountHTAccessorieSet = Convert.ToDouble(sAmountHTAccessorie.Replace(".", GsDecimalSeparator))
 					
 					GlobalVariables.GdAmountPointKitchenSet = Convert.ToDouble(sAmountKitchen.Replace(".", GsDecimalSeparator))
-					GlobalVariables.GdAmountPointWorkTopSet = Convert.ToDouble(sPrice.Replace(".", GsDecimalSeparator))
+					GlobalVariables.GdAmountPointWorkTopSet = Convert.ToDouble(sAmountWorkTop.Replace(".", GsDecimalSeparator))
 					
 					GlobalVariables.GdAmountPointApplianceSet = Convert.ToDouble(sAmountApp.Replace(".", GsDecimalSeparator))
 					GlobalVariables.GdAmountPointAccessorieSet = Convert.ToDouble(sAmountAcc.Replace(".", GsDecimalSeparator))
@@ -299,7 +298,7 @@ Partial Module UsefulFunction
 					GlobalVariables.GdDiffAppSave = dPriceAppSet
 					GlobalVariables.GdDiffAccSave = dPriceAccSet
 					
-					iCountMinPrice = dCodeGroup
+					dMinCodeGroup = dCodeGroup
 					
 					dDiffKit = dPriceKitSet
 					dDiffWorkTopWtp = dDiffWorkTop
@@ -307,17 +306,17 @@ Partial Module UsefulFunction
 					dDiffAcc = dPriceAccSet
 					
 					GlobalVariables.GdTotReelSaveDiff = dTotReelDiff
-					GlobalVariables.GsSetRef = GetStringFromListPosition(sData, iColPos)
-					GlobalVariables.GsSetPrice = GetStringFromListPosition(sData, iColPos2)
+					GlobalVariables.GsSetRef = GetStringFromListPosition(sData, iColSetRef)
+					GlobalVariables.GsSetPrice = GetStringFromListPosition(sData, iColSetPrice)
 					
-					GlobalVariables.GsSetRefFirst = GetStringFromListPosition(sData, iColPos)
-					GlobalVariables.GsSetPriceFirst = GetStringFromListPosition(sData, iColPos2)
+					GlobalVariables.GsSetRefFirst = GetStringFromListPosition(sData, iColSetRef)
+					GlobalVariables.GsSetPriceFirst = GetStringFromListPosition(sData, iColSetPrice)
 					
-					If GlobalVariables.GbDebugAllIncl Then DebugAllIncl(sData, sAmountKitchen, dPointKitchen, sPrice, dPointWorkTop, sAmountApp, dPointAppliance, sAmountAcc, dPointAccessorie, dTotReelDiff, dDiffKitTemp, dPriceKitSet, dDiffKit, dDiffWorkTopTemp, dDiffWorkTop, dDiffWorkTopWtp, dDiffAppTemp, dPriceAppSet, dDiffApp, dDiffAccTemp, dPriceAccSet, dDiffAcc, dDiffTemp, sGroupCode, iCountMinPrice)
+					If GlobalVariables.GbDebugAllIncl Then DebugAllIncl(sData, sAmountKitchen, dPointKitchen, sAmountWorkTop, dPointWorkTop, sAmountApp, dPointAppliance, sAmountAcc, dPointAccessorie, dTotReelDiff, dDiffKitTemp, dPriceKitSet, dDiffKit, dDiffWorkTopTemp, dDiffWorkTop, dDiffWorkTopWtp, dDiffAppTemp, dPriceAppSet, dDiffApp, dDiffAccTemp, dPriceAccSet, dDiffAcc, dDiffTemp, sGroupCode, dMinCodeGroup)
 				ElseIf System.Math.Round(dDiffKitTemp + dDiffAppTemp + dDiffAccTemp + dDiffWorkTopTemp, 2) = GlobalVariables.GdDiffSave Then
 					
-					If dCodeGroup <= iCountMinPrice Then
-						iCountMinPrice = dCodeGroup
+					If dCodeGroup <= dMinCodeGroup Then
+						dMinCodeGroup = dCodeGroup
 						
 						GlobalVariables.GdAmountHTKitchenSet = Convert.ToDouble(sAmountHTKitchen.Replace(".", GsDecimalSeparator))
 						GlobalVariables.GdAmountHTWorkTopSet = Convert.ToDouble(sAmountHTWorkTop.Replace(".", GsDecimalSeparator))
@@ -325,7 +324,7 @@ Partial Module UsefulFunction
 						GlobalVariables.GdAmountHTAccessorieSet = Convert.ToDouble(sAmountHTAccessorie.Replace(".", GsDecimalSeparator))
 						
 						GlobalVariables.GdAmountPointKitchenSet = Convert.ToDouble(sAmountKitchen.Replace(".", GsDecimalSeparator))
-						GlobalVariables.GdAmountPointWorkTopSet = Convert.ToDouble(sPrice.Replace(".", GsDecimalSeparator))
+						GlobalVariables.GdAmountPointWorkTopSet = Convert.ToDouble(sAmountWorkTop.Replace(".", GsDecimalSeparator))
 						GlobalVariables.GdAmountPointApplianceSet = Convert.ToDouble(sAmountApp.Replace(".", GsDecimalSeparator))
 						GlobalVariables.GdAmountPointAccessorieSet = Convert.ToDouble(sAmountAcc.Replace(".", GsDecimalSeparator))
 						
@@ -339,18 +338,18 @@ Partial Module UsefulFunction
 						dDiffApp = dPriceAppSet
 						dDiffAcc = dPriceAccSet
 						GlobalVariables.GdTotReelSaveDiff = dTotReelDiff
-						GlobalVariables.GsSetRef = GetStringFromListPosition(sData, iColPos)
-						GlobalVariables.GsSetPrice = GetStringFromListPosition(sData, iColPos2)
+						GlobalVariables.GsSetRef = GetStringFromListPosition(sData, iColSetRef)
+						GlobalVariables.GsSetPrice = GetStringFromListPosition(sData, iColSetPrice)
 						
-						GlobalVariables.GsSetRefFirst = GetStringFromListPosition(sData, iColPos)
-						GlobalVariables.GsSetPriceFirst = GetStringFromListPosition(sData, iColPos2)
+						GlobalVariables.GsSetRefFirst = GetStringFromListPosition(sData, iColSetRef)
+						GlobalVariables.GsSetPriceFirst = GetStringFromListPosition(sData, iColSetPrice)
 						
-						If GlobalVariables.GbDebugAllIncl Then DebugAllIncl(sData, sAmountKitchen, dPointKitchen, sPrice, dPointWorkTop, sAmountApp, dPointAppliance, sAmountAcc, dPointAccessorie, dTotReelDiff, dDiffKitTemp, dPriceKitSet, dDiffKit, dDiffWorkTopTemp, dDiffWorkTop, dDiffWorkTopWtp, dDiffAppTemp, dPriceAppSet, dDiffApp, dDiffAccTemp, dPriceAccSet, dDiffAcc, dDiffTemp, sGroupCode, iCountMinPrice)
+						If GlobalVariables.GbDebugAllIncl Then DebugAllIncl(sData, sAmountKitchen, dPointKitchen, sAmountWorkTop, dPointWorkTop, sAmountApp, dPointAppliance, sAmountAcc, dPointAccessorie, dTotReelDiff, dDiffKitTemp, dPriceKitSet, dDiffKit, dDiffWorkTopTemp, dDiffWorkTop, dDiffWorkTopWtp, dDiffAppTemp, dPriceAppSet, dDiffApp, dDiffAccTemp, dPriceAccSet, dDiffAcc, dDiffTemp, sGroupCode, dMinCodeGroup)
 					End If
 				End If
 				
 				
-				If GlobalVariables.GbDebugAll Then DebugAll(sData, sAmountKitchen, dPointKitchen, sPrice, dPointWorkTop, sAmountApp, dPointAppliance, sAmountAcc, dPointAccessorie, dTotReelDiff, dDiffKitTemp, dPriceKitSet, dDiffKit, dDiffWorkTopTemp, dDiffWorkTop, dDiffWorkTopWtp, dDiffAppTemp, dPriceAppSet, dDiffApp, dDiffAccTemp, dPriceAccSet, dDiffAcc, dDiffTemp, sGroupCode, iCountMinPrice)
+				If GlobalVariables.GbDebugAll Then DebugAll(sData, sAmountKitchen, dPointKitchen, sAmountWorkTop, dPointWorkTop, sAmountApp, dPointAppliance, sAmountAcc, dPointAccessorie, dTotReelDiff, dDiffKitTemp, dPriceKitSet, dDiffKit, dDiffWorkTopTemp, dDiffWorkTop, dDiffWorkTopWtp, dDiffAppTemp, dPriceAppSet, dDiffApp, dDiffAccTemp, dPriceAccSet, dDiffAcc, dDiffTemp, sGroupCode, dMinCodeGroup)
 				
 			End If
 		Next sData
@@ -370,8 +369,6 @@ Partial Module UsefulFunction
 	''' -2) gives 7.
 	''' </summary>
 	Public Function GetValueIfNegatif(ByVal dDiffKit As Double, ByVal dDiffApp As Double, ByVal dDiffAcc As Double) As Double
-		
-		Dim dTemp As Double
 		
 		Dim dDiffKitTemp As Double
 		Dim dDiffAppTemp As Double
@@ -393,9 +390,7 @@ Partial Module UsefulFunction
 			dDiffAccTemp = System.Math.Abs(dDiffAcc)
 		End If
 		
-		dTemp = dDiffKitTemp + dDiffAppTemp + dDiffAccTemp
-		
-		Return dTemp
+		Return dDiffKitTemp + dDiffAppTemp + dDiffAccTemp
 		
 	End Function
 	
@@ -439,7 +434,7 @@ Partial Module UsefulFunction
 		' Columns: 0 set reference, 1 model group, 2 code, 3 set price (also the tie-break code),
 		' 4 to 7 point totals for kitchen, appliance, accessory and worktop. Columns 8 to 11 hold
 		' the prices read inside GetTheBestSetFromFile.
-		GetTheBestSetFromFile(GlobalVariables.GsCSVtextFile, GlobalVariables.GsGP, GlobalVariables.GsCMP, 1, 0, 3, GlobalVariables.GdKitchenPointSet, 4, GlobalVariables.GdAppliancePointSet, 5, GlobalVariables.GdAccessoriePointSet, 6, GlobalVariables.GdWorkTopPointSet, 7)
+		GetTheBestSetFromFile(GlobalVariables.GsCSVtextFile, GlobalVariables.GsGP, GlobalVariables.GsCMP, CSV_COL_GROUP_MODEL_SET, CSV_COL_REF_SET, CSV_COL_PRICE_SET, GlobalVariables.GdKitchenPointSet, CSV_COL_KITCHEN_POINT_SET, GlobalVariables.GdAppliancePointSet, CSV_COL_APPLIANCE_POINT_SET, GlobalVariables.GdAccessoriePointSet, CSV_COL_ACCESSORIE_POINT_SET, GlobalVariables.GdWorkTopPointSet, CSV_COL_WORKTOP_POINT_SET)
 		
 		Dim RetVal As GlobalVariables.RetValSet
 		RetVal.sSetRef = GlobalVariables.GsSetRef
