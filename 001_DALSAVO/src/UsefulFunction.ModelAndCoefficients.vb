@@ -28,26 +28,26 @@ Module UsefulFunction
         ' Both arrays are sized so that index iObId exists, and only that slot is ever used.
         Dim sRefM(iObId) As String
         Dim sRefMName(iObId) As String
-        Dim sRefMPriceTmp As String
+        Dim sCatalogName As String
         Dim sRef As String
-        Dim iNoName As Integer
+        Dim iUnderscore As Integer
         Dim sNbGP As String
         Dim iNbGPNb As Integer
 
         'Get infos
-        sRef = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObId, 8)
-        'Get model info
-        sRefMPriceTmp = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObId, 1)
+        sRef = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_REF)
+        'Get catalogue name
+        sCatalogName = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_CATALOGNAME)
 
         sRefM(iObId) = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_MODELPRICECOLUMN)    'Get model Price Column
         sRefMName(iObId) = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_MODELCODE)   'Get model name
 
         'Uniformisation du nom
         If (sRefMName(iObId).Contains("_") = True) Then
-            iNoName = sRefMName(iObId).IndexOf("_")
+            iUnderscore = sRefMName(iObId).IndexOf("_")
             ' Cuts the model code at the first underscore so variants share one name, e.g.
             ' "AB12_L" becomes "AB12".
-            sRefMName(iObId) = sRefMName(iObId).Remove(iNoName, (sRefMName(iObId).Length - iNoName))
+            sRefMName(iObId) = sRefMName(iObId).Remove(iUnderscore, (sRefMName(iObId).Length - iUnderscore))
         End If
 
 
@@ -60,7 +60,7 @@ Module UsefulFunction
             Case Else
                 ' Like with "*name*" on both sides upper-cased is a case-insensitive substring
                 ' test. Any [, ?, # or * in the kit name acts as a wildcard.
-                If sRefMPriceTmp.ToUpper() Like ("*" & sRefSupplierKitName & "*").ToUpper() Then
+                If sCatalogName.ToUpper() Like ("*" & sRefSupplierKitName & "*").ToUpper() Then
                     ' The price column becomes the index into GiNbGP, so it must convert to an
                     ' integer within that array's bounds.
                     sNbGP = sRefM(iObId)

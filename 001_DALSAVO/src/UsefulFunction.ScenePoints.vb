@@ -15,7 +15,7 @@ Partial Module UsefulFunction
         Dim sGP As String
         Dim sCount As RetPrice
 
-        sRef = GoScene.ObjectGetInfo(GiSessionId, iObId, 8)
+        sRef = GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_REF)
         sEcoPart = GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_ECOPARTMOBCODE)
         sType = GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_TYPE)
         sLayer = GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_LAYER)
@@ -79,7 +79,7 @@ Partial Module UsefulFunction
         Dim sRef As String
         Dim sCount As RetPrice
 
-        sRef = GoScene.ObjectGetInfo(GiSessionId, iObId, 8)
+        sRef = GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_REF)
         sEcoPart = GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_ECOPARTMOBCODE)
         sType = GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_TYPE)
         If sRef = "" And sType = "17" Then
@@ -124,7 +124,7 @@ Partial Module UsefulFunction
         Dim sRef As String
         Dim sCount As RetPrice
 
-        sRef = GoScene.ObjectGetInfo(GiSessionId, iObId, 8)
+        sRef = GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_REF)
         sEcoPart = GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_ECOPARTMOBCODE)
         sType = GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_TYPE)
         If sRef = "" And sType = "17" Then
