@@ -5,7 +5,7 @@ Partial Module UsefulFunction
         'Ici, on affiche les résultats du calcul de prix de vente net pour
         'cuisine, plan de travail, électroménager et accessoires dans une datagridview.
 
-        Dim bEuroPtsDisplay As Boolean : bEuroPtsDisplay = True
+        Dim bEuroPtsDisplay As Boolean = True
 
         ' With no set price the method stops before touching the grid or totals. The message
         ' follows GLanguage, and any unknown code gets the English text.
@@ -51,18 +51,18 @@ Partial Module UsefulFunction
         Dim dTotalKitchen, dTotalWorkTop, dTotalAppliance, dTotalAccessoire As Double
         Dim dNotUsedKitchen, dNotUsedAppliance, dNotUsedAccessorie, dNotUsedTotal, dOrderSupplemnt As Double
 
-        Dim oGsPointValueAcc, oGsPointValueApp As Double
+        Dim dPointValueAcc, dPointValueApp As Double
         ' The String is converted implicitly to Double after the same swap.
-        oGsPointValueAcc = GsPointValueAcc.Replace(".", GsDecimalSeparator)
-        oGsPointValueApp = GsPointValueApp.Replace(".", GsDecimalSeparator)
+        dPointValueAcc = GsPointValueAcc.Replace(".", GsDecimalSeparator)
+        dPointValueApp = GsPointValueApp.Replace(".", GsDecimalSeparator)
 
         ' A zero accessory or appliance point value falls back to the kitchen base point value.
         ' For example, "0" becomes the base value, say 2.5, so 400 points give 1000.
-        If oGsPointValueAcc = 0 Then
-            oGsPointValueAcc = dBasePointValue
+        If dPointValueAcc = 0 Then
+            dPointValueAcc = dBasePointValue
         End If
-        If oGsPointValueApp = 0 Then
-            oGsPointValueApp = dBasePointValue
+        If dPointValueApp = 0 Then
+            dPointValueApp = dBasePointValue
         End If
 
         Dim dBaseSetPrice As Double = Convert.ToDouble(sSetPrice)
@@ -122,12 +122,12 @@ Partial Module UsefulFunction
         dCountOtherKitchenHT = Math.Round(GdCountOtherKitchenHT, 2)
 
 
-        dAmountPointApplianceSet = Math.Round(GdAmountPointApplianceSet * oGsPointValueApp, 2)
-        dAppliancePointSet = Math.Round(GdAppliancePointSet * oGsPointValueApp, 2)
+        dAmountPointApplianceSet = Math.Round(GdAmountPointApplianceSet * dPointValueApp, 2)
+        dAppliancePointSet = Math.Round(GdAppliancePointSet * dPointValueApp, 2)
 
 
-        dAmountPointAccessorieSet = Math.Round(GdAmountPointAccessorieSet * oGsPointValueAcc, 2)
-        dAccessoirePointSet = Math.Round(GdAccessoriePointSet * oGsPointValueAcc, 2)
+        dAmountPointAccessorieSet = Math.Round(GdAmountPointAccessorieSet * dPointValueAcc, 2)
+        dAccessoirePointSet = Math.Round(GdAccessoriePointSet * dPointValueAcc, 2)
 
 
         'To display results in the datagridview.
@@ -139,7 +139,7 @@ Partial Module UsefulFunction
 
         GfForm.NGDS_DGV(ColNGDSKitName, RowNGDSKitName).Value = GsGroupKitchen
         GfForm.NGDS_DGV(ColNGDSKitSetValue, RowNGDSKitSetValue).Value = Math.Round(dAmountPointKitchenSet * dCoefABrut * decCvente, 2)
-        Dim sEstimate_TotalPurchasePrice_Kitchen, sEstimate_TotalPurchasePrice_Appliance, sEstimate_TotalPurchasePrice_Accessory As String
+        Dim sEstimate_TotalSalePrice_Kitchen, sEstimate_TotalSalePrice_Appliance, sEstimate_TotalSalePrice_Accessory As String
         Dim iRowIndex_KitchenHead, iRowIndex_ApplianceHead, iRowIndex_AccessoryHead As Integer
         ' The heading strings must be integers, because Convert.ToInt32 throws on any other text.
         ' The keyword row is the heading value plus one, passed as both its start and end.
@@ -147,17 +147,17 @@ Partial Module UsefulFunction
         iRowIndex_ApplianceHead = Convert.ToInt32(GsApplianceHeading) + 1
         iRowIndex_AccessoryHead = Convert.ToInt32(GsAccessorieHeading) + 1
 
-        sEstimate_TotalPurchasePrice_Kitchen = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_KitchenHead & "," & iRowIndex_KitchenHead & ",2)")
-        sEstimate_TotalPurchasePrice_Appliance = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_ApplianceHead & "," & iRowIndex_ApplianceHead & ",2)")
-        sEstimate_TotalPurchasePrice_Accessory = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_AccessoryHead & "," & iRowIndex_AccessoryHead & ",2)")
+        sEstimate_TotalSalePrice_Kitchen = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_KitchenHead & "," & iRowIndex_KitchenHead & ",2)")
+        sEstimate_TotalSalePrice_Appliance = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_ApplianceHead & "," & iRowIndex_ApplianceHead & ",2)")
+        sEstimate_TotalSalePrice_Accessory = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_AccessoryHead & "," & iRowIndex_AccessoryHead & ",2)")
 
         'Do Not truncate Sceen.Total
-        If Math.Abs(dKitchenPointSet - Convert.ToDouble(sEstimate_TotalPurchasePrice_Kitchen.Replace(".", GsDecimalSeparator))) < 1 Then
+        If Math.Abs(dKitchenPointSet - Convert.ToDouble(sEstimate_TotalSalePrice_Kitchen.Replace(".", GsDecimalSeparator))) < 1 Then
             ' When the computed kitchen scene value is within 1 of the scene's own heading total,
             ' the scene total is used instead. This stops point-conversion rounding from showing
             ' up as a small unused amount or supplement. For example, a computed 1234.56 against a
             ' scene value of "1234.9" uses 1234.9.
-            dKitchenPointSet = Convert.ToDouble(sEstimate_TotalPurchasePrice_Kitchen.Replace(".", GsDecimalSeparator))
+            dKitchenPointSet = Convert.ToDouble(sEstimate_TotalSalePrice_Kitchen.Replace(".", GsDecimalSeparator))
         End If
 
         GfForm.NGDS_DGV(ColNGDSKitScnValue, RowNGDSKitScnValue).Value = Math.Round(dKitchenPointSet * dCoefABrut * decCvente, 2)
