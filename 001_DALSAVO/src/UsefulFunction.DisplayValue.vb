@@ -18,9 +18,6 @@ Partial Module UsefulFunction
                     ByVal dCoefANetApp As Double, ByVal decCvente As Double)
 
         'Move here from AdditionalOption code as the values are being used for calculation earlier in the process
-        Dim decA As Double
-        Dim decG As Double
-        Dim decH As Double
         Dim decAmountKitchen As Double
         Dim decAmountAppliance As Double
         Dim decAmountAccessorie As Double
@@ -123,14 +120,11 @@ Partial Module UsefulFunction
 
         ReadDisplayCalculateSetting()
 
-        Dim decShowRoom As Decimal
-        Dim decAmountAddOptions As Decimal
         Dim VariationHT As Double
         Dim VariationHT1 As Double
-        Dim i As Integer
-        Dim dTempVarHeadingCodeKitchen As Double
-        Dim dTempVarHeadingCodeAppliance As Integer
-        Dim dTempVarHeadingCodeAccessorie As Integer
+        Dim iRowIndex_KitchenHead As Integer
+        Dim iRowIndex_ApplianceHead As Integer
+        Dim iRowIndex_AccessoryHead As Integer
         Dim VariationMobilier As Double
         Dim VariationElectro As Double
         Dim VariationAccessoire As Double
@@ -200,27 +194,27 @@ Partial Module UsefulFunction
 
         ' The keyword queries below use each heading code plus one. Convert.ToInt32 throws if a
         ' heading code is not numeric.
-        i = Convert.ToInt32(GsKitchenHeading) + 1
+        iRowIndex_KitchenHead = Convert.ToInt32(GsKitchenHeading) + 1
 
         'Heading Appliances
         '--------------------
-        dTempVarHeadingCodeAppliance = Convert.ToInt32(GsApplianceHeading) + 1
+        iRowIndex_ApplianceHead = Convert.ToInt32(GsApplianceHeading) + 1
 
         'Heading Accessories
         '---------------------
-        dTempVarHeadingCodeAccessorie = Convert.ToInt32(GsAccessorieHeading) + 1
+        iRowIndex_AccessoryHead = Convert.ToInt32(GsAccessorieHeading) + 1
 
-        Dim dSetVenteValue As String = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & i & "," & i & ",2)")
-        Dim dSetVenteValueAppForm41 As String = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & dTempVarHeadingCodeAppliance & "," & dTempVarHeadingCodeAppliance & ",2)")
-        Dim dSetVenteValueAccForm41 As String = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & dTempVarHeadingCodeAccessorie & "," & dTempVarHeadingCodeAccessorie & ",2)")
+        Dim sEstimate_TotalSalePrice_Kitchen As String = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_KitchenHead & "," & iRowIndex_KitchenHead & ",2)")
+        Dim sEstimate_TotalSalePrice_Appliance As String = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_ApplianceHead & "," & iRowIndex_ApplianceHead & ",2)")
+        Dim sEstimate_TotalSalePrice_Accessory As String = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_AccessoryHead & "," & iRowIndex_AccessoryHead & ",2)")
 
 
         'Funiture
 
         'modif duretour m-d-y
-        'compare dSetVenteValue point et valueSet(value kitchen object variable)
-        If Math.Abs(decAmountKitchen - Convert.ToDouble(dSetVenteValue)) < 1 Then
-            decAmountKitchen = Convert.ToDouble(dSetVenteValue)
+        'compare sEstimate_TotalSalePrice_Kitchen point et valueSet(value kitchen object variable)
+        If Math.Abs(decAmountKitchen - Convert.ToDouble(sEstimate_TotalSalePrice_Kitchen)) < 1 Then
+            decAmountKitchen = Convert.ToDouble(sEstimate_TotalSalePrice_Kitchen)
         End If
         'End of modif duretour m-d-y
 
@@ -240,8 +234,6 @@ Partial Module UsefulFunction
             GfForm.GDS_DGV.Item(3, 0).Style.ForeColor = Color.Black
             GfForm.GDS_DGV.Item(3, 0).Value = Math.Round(0.0, 2)
 
-            Dim variation1 As Double = GfForm.GDS_DGV.Item(3, 0).Value
-
             GfForm.GDS_DGV.Item(4, 0).Value = Math.Abs(VariationMobilier)
 
             ' From here VariationMobilier holds the surcharge cell value, or 0.
@@ -249,8 +241,6 @@ Partial Module UsefulFunction
         Else
             GfForm.GDS_DGV.Item(3, 0).Style.ForeColor = Color.Red
             GfForm.GDS_DGV.Item(3, 0).Value = VariationMobilier
-
-            Dim variation1 As Double = GfForm.GDS_DGV.Item(3, 0).Value
 
             GfForm.GDS_DGV.Item(4, 0).Value = Math.Round(0.0, 2)
 
@@ -264,8 +254,8 @@ Partial Module UsefulFunction
         ' dCoefANetApp.
         GfForm.GDS_DGV.Item(1, 1).Value = Math.Round(dAmountPointAppSet * dCoefRemNet * decCvente, 2)
 
-        If Math.Abs(decAmountAppliance - Convert.ToDouble(dSetVenteValueAppForm41)) < 1 Then
-            decAmountAppliance = Convert.ToDouble(dSetVenteValueAppForm41)
+        If Math.Abs(decAmountAppliance - Convert.ToDouble(sEstimate_TotalSalePrice_Appliance)) < 1 Then
+            decAmountAppliance = Convert.ToDouble(sEstimate_TotalSalePrice_Appliance)
         End If
 
         GfForm.GDS_DGV.Item(2, 1).Value = Math.Round(decAmountAppliance * dCoefANetApp * decCvente, 2)
@@ -277,16 +267,12 @@ Partial Module UsefulFunction
             GfForm.GDS_DGV.Item(3, 1).Style.ForeColor = Color.Black
             GfForm.GDS_DGV.Item(3, 1).Value = Math.Round(0.0, 2)
 
-            Dim variation1 As Double = GfForm.GDS_DGV.Item(3, 1).Value
-
             GfForm.GDS_DGV.Item(4, 1).Value = Math.Abs(VariationElectro)
 
             VariationElectro = GfForm.GDS_DGV.Item(4, 1).Value
         Else
             GfForm.GDS_DGV.Item(3, 1).Style.ForeColor = Color.Red
             GfForm.GDS_DGV.Item(3, 1).Value = VariationElectro
-
-            Dim variation1 As Double = GfForm.GDS_DGV.Item(3, 1).Value
 
             GfForm.GDS_DGV.Item(4, 1).Value = Math.Round(0.0, 2)
 
@@ -298,8 +284,8 @@ Partial Module UsefulFunction
 
         GfForm.GDS_DGV.Item(1, 2).Value = Math.Round(dAmountPointAccSet * dCoefRemNet * decCvente, 2)
 
-        If Math.Abs(decAmountAccessorie - Convert.ToDouble(dSetVenteValueAccForm41)) < 1 Then
-            decAmountAccessorie = Convert.ToDouble(dSetVenteValueAccForm41)
+        If Math.Abs(decAmountAccessorie - Convert.ToDouble(sEstimate_TotalSalePrice_Accessory)) < 1 Then
+            decAmountAccessorie = Convert.ToDouble(sEstimate_TotalSalePrice_Accessory)
         End If
 
         GfForm.GDS_DGV.Item(2, 2).Value = Math.Round(decAmountAccessorie * dCoefANetAcc * decCvente, 2)
