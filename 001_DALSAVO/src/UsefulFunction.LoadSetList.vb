@@ -17,22 +17,22 @@ Partial Module UsefulFunction
         Dim iObjectId As Integer
         Dim sResultat As String
         Dim iHeading As Integer
-        Dim iQuantity As Double
-        iNbOBj = GlobalVariables.GoScene.HeadingGetObjectsNb(GiSessionId, 0, 0)
+        Dim dQuantity As Double
+        iNbOBj = GlobalVariables.GoScene.HeadingGetObjectsNb(GiSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED)
         ' Headings are indexed from 1. A count of 0 skips the loop.
         For iHeading = 1 To iNbOBj
-            iObjectId = GlobalVariables.GoScene.HeadingGetObjectId(GiSessionId, 0, 0, iHeading)
+            iObjectId = GlobalVariables.GoScene.HeadingGetObjectId(GiSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED, iHeading)
             sResultat = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, OBJINFO_QUANTITY)
             ' CDbl parses with the current culture, so a dot is turned into its decimal separator.
-            iQuantity = CDbl(sResultat.Replace(".", GsDecimalSeparator))
+            dQuantity = CDbl(sResultat.Replace(".", GsDecimalSeparator))
             ' CInt rounds half to even, so a quantity of 2.5 is stored as 2. The array is indexed
             ' by object id, not by heading position.
-            GlobalVariables.GiNbAddQte(iObjectId) = CInt(iQuantity)
+            GlobalVariables.GiNbAddQte(iObjectId) = CInt(dQuantity)
         Next
 
         If GlobalVariables.GbDebugCountObj = True Then
             ' After the loop only the last object's id and quantity are shown.
-            MsgBox("iObjectId : " & iObjectId & vbNewLine & "Nbre Occ : " & iQuantity & vbNewLine & "Nbre Obj : " & iNbOBj, , "GbDebugCountObj")
+            MsgBox("iObjectId : " & iObjectId & vbNewLine & "Nbre Occ : " & dQuantity & vbNewLine & "Nbre Obj : " & iNbOBj, , "GbDebugCountObj")
         End If
 
         Return iNbOBj
@@ -135,7 +135,7 @@ Partial Module UsefulFunction
         Dim dLastValue As Double
         Dim i As Integer
         Dim sRefList As String
-        Dim sTruc As String = ""
+        Dim sSetPrice As String = ""
         Dim sRefGP As String = ""
         Dim sRefCMP As String = ""
         Dim dPointValueKit As Double
@@ -170,24 +170,24 @@ Partial Module UsefulFunction
 
         For Each sChaine As String In sInputFile
 
-            sRefGP = GetStringFromListPosition(sChaine, 1)
-            sRefCMP = GetStringFromListPosition(sChaine, 2)
+            sRefGP = GetStringFromListPosition(sChaine, CSV_COL_GROUP_MODEL_SET)
+            sRefCMP = GetStringFromListPosition(sChaine, CSV_COL_MODEL_SET)
 
             ' Only lines whose fields 1 and 2 equal the current GP and CMP are listed. Fields 0,
             ' 3, 4 to 6 and 8 to 10 are read, and field 7 is not.
             If sRefGP = GlobalVariables.GsGP And sRefCMP = GlobalVariables.GsCMP Then
 
 
-                sRefList = GetStringFromListPosition(sChaine, 0)
-                sTruc = GetStringFromListPosition(sChaine, 3)
+                sRefList = GetStringFromListPosition(sChaine, CSV_COL_REF_SET)
+                sSetPrice = GetStringFromListPosition(sChaine, CSV_COL_PRICE_SET)
 
-                GlobalVariables.GsSetListPrice(i) = sTruc
-                GlobalVariables.GsSetListAmountPointKitchen(i) = GetStringFromListPosition(sChaine, 4)
-                GlobalVariables.GsSetListAmountPointAppliance(i) = GetStringFromListPosition(sChaine, 5)
-                GlobalVariables.GsSetListAmountPointAccessorie(i) = GetStringFromListPosition(sChaine, 6)
-                GlobalVariables.GsSetListAmountKitchen(i) = GetStringFromListPosition(sChaine, 8)
-                GlobalVariables.GsSetListAmountAppliance(i) = GetStringFromListPosition(sChaine, 9)
-                GlobalVariables.GsSetListAmountAccessorie(i) = GetStringFromListPosition(sChaine, 10)
+                GlobalVariables.GsSetListPrice(i) = sSetPrice
+                GlobalVariables.GsSetListAmountPointKitchen(i) = GetStringFromListPosition(sChaine, CSV_COL_KITCHEN_POINT_SET)
+                GlobalVariables.GsSetListAmountPointAppliance(i) = GetStringFromListPosition(sChaine, CSV_COL_APPLIANCE_POINT_SET)
+                GlobalVariables.GsSetListAmountPointAccessorie(i) = GetStringFromListPosition(sChaine, CSV_COL_ACCESSORIE_POINT_SET)
+                GlobalVariables.GsSetListAmountKitchen(i) = GetStringFromListPosition(sChaine, CSV_COL_KITCHEN_PRICE_SET)
+                GlobalVariables.GsSetListAmountAppliance(i) = GetStringFromListPosition(sChaine, CSV_COL_APPLIANCE_PRICE_SET)
+                GlobalVariables.GsSetListAmountAccessorie(i) = GetStringFromListPosition(sChaine, CSV_COL_ACCESSORIE_PRICE_SET)
                 GlobalVariables.GfSLFForm.SETLIST_DGV.Rows.Add(1)
                 GlobalVariables.GfSLFForm.SETLIST_DGV.Item(0, i).Value = sRefList
 
@@ -196,7 +196,7 @@ Partial Module UsefulFunction
                 d8Value = decCvente * Convert.ToDouble(GlobalVariables.GfSGForm.RemNet_TBX.Text)
                 d7Value = decCvente - (d8Value * 0.01)
 
-                d1Value = Math.Round(Convert.ToDouble(sTruc) * d7Value, 2)
+                d1Value = Math.Round(Convert.ToDouble(sSetPrice) * d7Value, 2)
 
                 ' Maximum discount is the point value of kitchen, appliance and accessory, each
                 ' rounded to cents separately, minus the net bundle price d1.
@@ -235,8 +235,8 @@ Partial Module UsefulFunction
                 dLastValue = d5Value - d6Value
 
                 ' Column 1 is the value before decCvente and column 2 the value after it.
-                GlobalVariables.GfSLFForm.SETLIST_DGV.Item(1, i).Value = CDbl(System.Math.Round((dLastValue / decCvente), 2))
-                GlobalVariables.GfSLFForm.SETLIST_DGV.Item(2, i).Value = CDbl(System.Math.Round(dLastValue, 2))
+                GlobalVariables.GfSLFForm.SETLIST_DGV.Item(1, i).Value = System.Math.Round((dLastValue / decCvente), 2)
+                GlobalVariables.GfSLFForm.SETLIST_DGV.Item(2, i).Value = System.Math.Round(dLastValue, 2)
                 ' Column 3 keeps i, the index into the GsSetList arrays, so a row can still be
                 ' matched to its data after the sort.
                 GlobalVariables.GfSLFForm.SETLIST_DGV.Item(3, i).Value = i
