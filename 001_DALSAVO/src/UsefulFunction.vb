@@ -134,8 +134,7 @@ Partial Module UsefulFunction
     Private ColNGDSAppNUSEValue As Integer = 3
     Private RowNGDSAppNUSEValue As Integer = 1
     Private ColNGDSAppSUPValue As Integer = 4
-    Private RowNGDSAppSUPValue As Integer =
-        1
+    Private RowNGDSAppSUPValue As Integer = 1
 
     Private ColNGDSAccName As Integer = 0
     Private RowNGDSAccName As Integer = 2
@@ -321,7 +320,7 @@ Partial Module UsefulFunction
 
         ' *--- Open the file and identify the supplier via the "Supplier Id" field
 
-        Dim sSupplierId As String = ""
+        Dim sSupplierName As String = ""
 
         ' Both arrays are emptied before reading so that a failed read leaves no lines from an
         ' earlier file behind.
@@ -366,7 +365,7 @@ Partial Module UsefulFunction
                     If GfForm.OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
                         GbCancel = True
                     End If
-                    Return sSupplierId
+                    Return sSupplierName
 
                 Else
 
@@ -401,15 +400,15 @@ Partial Module UsefulFunction
                 GbCancel = True
             End If
 
-            Return sSupplierId
+            Return sSupplierName
 
         End Try
 
         ' An empty file never enters the loop, so GsSupplierId keeps whatever value it held before
         ' this call, and that value is the one identified here.
-        sSupplierId = NIdentifySupplier(GsSupplierId)
+        sSupplierName = NIdentifySupplier(GsSupplierId)
 
-        Return sSupplierId
+        Return sSupplierName
 
     End Function
 
@@ -422,7 +421,7 @@ Partial Module UsefulFunction
 
         ' *--- Open the file and identify the supplier via the "Supplier Id" field
 
-        Dim sSupplierId As String = ""
+        Dim sSupplierName As String = ""
 
         GsSupplierFileName = GsFileNameSetCsv
         ' VB string comparison treats "" as equal to Nothing, so an empty path also falls back to
@@ -469,7 +468,7 @@ Partial Module UsefulFunction
                         GbCancel = True
                     End If
 
-                    Return sSupplierId
+                    Return sSupplierName
 
                 Else
 
@@ -478,7 +477,7 @@ Partial Module UsefulFunction
                     ' *-- Save the current file
                     GbOk = GoScene.SceneSetCustomInfo(GiSessionId, GsSupplierFileName, "KeyScnSetSupplierFileName")
 
-                    sSupplierId = NIdentifySupplier(GsSupplierId)
+                    sSupplierName = NIdentifySupplier(GsSupplierId)
 
                     NLoadSetListInForm(sCSVtextFile, GetCoefABrut, GetCoefANetAcc, GetCoefANetApp, GetCoefCVente)
 
@@ -514,11 +513,11 @@ Partial Module UsefulFunction
                 GbCancel = True
             End If
 
-            Return sSupplierId
+            Return sSupplierName
 
         End Try
 
-        Return sSupplierId
+        Return sSupplierName
 
     End Function
 
