@@ -9,20 +9,20 @@ Partial Module UsefulFunction
 		
 		Dim sObjRef As String
 		Dim sNameObj As String
-		Dim sTabcatNameObjList() As String
+		Dim sRefParts() As String
 		Dim sRefTemp As String
 		Dim sData As String
 		
 		sObjRef = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_REF)
 		' Split always yields at least one element, so index 0 exists even for an empty reference
 		' string.
-		sTabcatNameObjList = Split(sObjRef, "_")
-		sTabcatNameObjList(0) = Replace(sTabcatNameObjList(0), " ", "")
-		sTabcatNameObjList(0) = Replace(sTabcatNameObjList(0), "-", "")
-		sTabcatNameObjList(0) = Replace(sTabcatNameObjList(0), ".", "")
-		sTabcatNameObjList(0) = Replace(sTabcatNameObjList(0), "/", "")
-		sTabcatNameObjList(0) = Replace(sTabcatNameObjList(0), "\", "")
-		sTabcatNameObjList(0) = Replace(sTabcatNameObjList(0), "+", "")
+		sRefParts = Split(sObjRef, "_")
+		sRefParts(0) = Replace(sRefParts(0), " ", "")
+		sRefParts(0) = Replace(sRefParts(0), "-", "")
+		sRefParts(0) = Replace(sRefParts(0), ".", "")
+		sRefParts(0) = Replace(sRefParts(0), "/", "")
+		sRefParts(0) = Replace(sRefParts(0), "\", "")
+		sRefParts(0) = Replace(sRefParts(0), "+", "")
 		
 		'Look to verify that it's not a bad reference
 		
@@ -36,7 +36,7 @@ Partial Module UsefulFunction
 			' The object is rejected only when its cleaned reference prefix equals column 12 of
 			' some CSV line. Every other object returns True, even when no heading branch below
 			' matches.
-			If sRefTemp = sTabcatNameObjList(0) Then
+			If sRefTemp = sRefParts(0) Then
 				Return False
 			End If
 		Next 
