@@ -185,7 +185,7 @@ Partial Module UsefulFunction
 		Dim dDiffWorkTopTemp As Double
 		Dim dDiffWorkTop As Double
 		Dim sRefGroup As String
-		Dim dMinCodeGroup As Double
+		Dim dMinPrice As Double
 		Dim dCodeGroup As Double
 		Dim dPriceKitSet As Double
 		Dim dPriceAppSet As Double
@@ -213,8 +213,8 @@ Partial Module UsefulFunction
 		
 		dDiffTemp = 0
 		' Local to each call, so the tie-break minimum restarts with every file scan. It holds the
-		' code of the line saved last during this call.
-		dMinCodeGroup = 100000
+		' set price of the line saved last during this call.
+		dMinPrice = 100000
 		dCodeGroup = 0
 		dTotReelDiff = 0
 		
@@ -298,7 +298,7 @@ Partial Module UsefulFunction
 					GlobalVariables.GdDiffAppSave = dPriceAppSet
 					GlobalVariables.GdDiffAccSave = dPriceAccSet
 					
-					dMinCodeGroup = dCodeGroup
+					dMinPrice = dCodeGroup
 					
 					dDiffKit = dPriceKitSet
 					dDiffWorkTopWtp = dDiffWorkTop
@@ -312,11 +312,11 @@ Partial Module UsefulFunction
 					GlobalVariables.GsSetRefFirst = GetStringFromListPosition(sData, iColSetRef)
 					GlobalVariables.GsSetPriceFirst = GetStringFromListPosition(sData, iColSetPrice)
 					
-					If GlobalVariables.GbDebugAllIncl Then DebugAllIncl(sData, sAmountKitchen, dPointKitchen, sAmountWorkTop, dPointWorkTop, sAmountApp, dPointAppliance, sAmountAcc, dPointAccessorie, dTotReelDiff, dDiffKitTemp, dPriceKitSet, dDiffKit, dDiffWorkTopTemp, dDiffWorkTop, dDiffWorkTopWtp, dDiffAppTemp, dPriceAppSet, dDiffApp, dDiffAccTemp, dPriceAccSet, dDiffAcc, dDiffTemp, sGroupCode, dMinCodeGroup)
+					If GlobalVariables.GbDebugAllIncl Then DebugAllIncl(sData, sAmountKitchen, dPointKitchen, sAmountWorkTop, dPointWorkTop, sAmountApp, dPointAppliance, sAmountAcc, dPointAccessorie, dTotReelDiff, dDiffKitTemp, dPriceKitSet, dDiffKit, dDiffWorkTopTemp, dDiffWorkTop, dDiffWorkTopWtp, dDiffAppTemp, dPriceAppSet, dDiffApp, dDiffAccTemp, dPriceAccSet, dDiffAcc, dDiffTemp, sGroupCode, dMinPrice)
 				ElseIf System.Math.Round(dDiffKitTemp + dDiffAppTemp + dDiffAccTemp + dDiffWorkTopTemp, 2) = GlobalVariables.GdDiffSave Then
 					
-					If dCodeGroup <= dMinCodeGroup Then
-						dMinCodeGroup = dCodeGroup
+					If dCodeGroup <= dMinPrice Then
+						dMinPrice = dCodeGroup
 						
 						GlobalVariables.GdAmountHTKitchenSet = Convert.ToDouble(sAmountHTKitchen.Replace(".", GsDecimalSeparator))
 						GlobalVariables.GdAmountHTWorkTopSet = Convert.ToDouble(sAmountHTWorkTop.Replace(".", GsDecimalSeparator))
@@ -344,12 +344,12 @@ Partial Module UsefulFunction
 						GlobalVariables.GsSetRefFirst = GetStringFromListPosition(sData, iColSetRef)
 						GlobalVariables.GsSetPriceFirst = GetStringFromListPosition(sData, iColSetPrice)
 						
-						If GlobalVariables.GbDebugAllIncl Then DebugAllIncl(sData, sAmountKitchen, dPointKitchen, sAmountWorkTop, dPointWorkTop, sAmountApp, dPointAppliance, sAmountAcc, dPointAccessorie, dTotReelDiff, dDiffKitTemp, dPriceKitSet, dDiffKit, dDiffWorkTopTemp, dDiffWorkTop, dDiffWorkTopWtp, dDiffAppTemp, dPriceAppSet, dDiffApp, dDiffAccTemp, dPriceAccSet, dDiffAcc, dDiffTemp, sGroupCode, dMinCodeGroup)
+						If GlobalVariables.GbDebugAllIncl Then DebugAllIncl(sData, sAmountKitchen, dPointKitchen, sAmountWorkTop, dPointWorkTop, sAmountApp, dPointAppliance, sAmountAcc, dPointAccessorie, dTotReelDiff, dDiffKitTemp, dPriceKitSet, dDiffKit, dDiffWorkTopTemp, dDiffWorkTop, dDiffWorkTopWtp, dDiffAppTemp, dPriceAppSet, dDiffApp, dDiffAccTemp, dPriceAccSet, dDiffAcc, dDiffTemp, sGroupCode, dMinPrice)
 					End If
 				End If
 				
 				
-				If GlobalVariables.GbDebugAll Then DebugAll(sData, sAmountKitchen, dPointKitchen, sAmountWorkTop, dPointWorkTop, sAmountApp, dPointAppliance, sAmountAcc, dPointAccessorie, dTotReelDiff, dDiffKitTemp, dPriceKitSet, dDiffKit, dDiffWorkTopTemp, dDiffWorkTop, dDiffWorkTopWtp, dDiffAppTemp, dPriceAppSet, dDiffApp, dDiffAccTemp, dPriceAccSet, dDiffAcc, dDiffTemp, sGroupCode, dMinCodeGroup)
+				If GlobalVariables.GbDebugAll Then DebugAll(sData, sAmountKitchen, dPointKitchen, sAmountWorkTop, dPointWorkTop, sAmountApp, dPointAppliance, sAmountAcc, dPointAccessorie, dTotReelDiff, dDiffKitTemp, dPriceKitSet, dDiffKit, dDiffWorkTopTemp, dDiffWorkTop, dDiffWorkTopWtp, dDiffAppTemp, dPriceAppSet, dDiffApp, dDiffAccTemp, dPriceAccSet, dDiffAcc, dDiffTemp, sGroupCode, dMinPrice)
 				
 			End If
 		Next sData
