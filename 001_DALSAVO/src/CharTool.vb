@@ -1,5 +1,5 @@
 ''' <summary>
-''' Class description
+''' Single characters as Char constants, each built from its character code.
 ''' </summary>
 Public Class CharTool
     ''' <summary>

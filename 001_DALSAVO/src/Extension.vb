@@ -1,5 +1,5 @@
 ''' <summary>
-''' Class Extension
+''' File name extensions, each with its leading dot.
 ''' </summary>
 Public Class Extension
     ''' <summary>

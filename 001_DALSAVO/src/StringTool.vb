@@ -1,5 +1,5 @@
 ''' <summary>
-''' Class StringTool
+''' Punctuation, signs and words as String constants.
 ''' </summary>
 Public Class StringTool
     Public Const Asterisk As String = "*"

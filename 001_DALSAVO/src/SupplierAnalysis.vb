@@ -1,5 +1,5 @@
 ''' <summary> 
-''' Class SupplierAnalysis
+''' Finds the supplier of the current heading's catalogue and whether its articles are to be ordered.
 ''' </summary> 
 Public Class SupplierAnalysis
 
