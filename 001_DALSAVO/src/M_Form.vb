@@ -181,7 +181,7 @@ Partial Public Class M_Form
         ' The worktop checkbox is restored from GbWTchb only for these two supplier ids. Other
         ' suppliers keep the designer default, unticked.
         Select Case GsSupplierId
-            Case "89", "164"
+            Case CODE_SUPPLIER_IM, CODE_SUPPLIER_PI
                 WTSet_CHB.Checked = GbWTchb
         End Select
 
@@ -262,7 +262,7 @@ Partial Public Class M_Form
     End Sub
     Private Sub NPriceListeChoice_CBX_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles NPriceListeChoice_CBX.SelectedIndexChanged
 
-        Dim IndexTmpSet As Integer = 0
+        Dim iObjectId As Integer = 0
 
         GiId_PriceListeCBX = NPriceListeChoice_CBX.SelectedIndex
 
@@ -316,18 +316,18 @@ Partial Public Class M_Form
                     If ObjectsBelongToGoodSupplier(GiSessionId, GiNbObjHeading) Then
                         For i As Integer = 1 To GiNbObjHeading
 
-                            IndexTmpSet = GoScene.HeadingGetObjectId(GiSessionId, 0, 0, i)
+                            iObjectId = GoScene.HeadingGetObjectId(GiSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED, i)
 
-                            ModelScene(GiSessionId, IndexTmpSet, GiNbObjHeading)
+                            ModelScene(GiSessionId, iObjectId, GiNbObjHeading)
 
                         Next
                     Else
 
                         For i As Integer = 1 To GiNbObjHeading
 
-                            IndexTmpSet = GoScene.HeadingGetObjectId(GiSessionId, 0, 0, i)
+                            iObjectId = GoScene.HeadingGetObjectId(GiSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED, i)
 
-                            ModelScene(GiSessionId, IndexTmpSet, GiNbObjHeading)
+                            ModelScene(GiSessionId, iObjectId, GiNbObjHeading)
 
                         Next
 
@@ -354,9 +354,9 @@ Partial Public Class M_Form
 
                     For i As Integer = 1 To GiNbObjHeading
 
-                        IndexTmpSet = GoScene.HeadingGetObjectId(GiSessionId, 0, 0, i)
+                        iObjectId = GoScene.HeadingGetObjectId(GiSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED, i)
 
-                        ObjectsBelongToGoodCatalog(GiSessionId, IndexTmpSet)
+                        ObjectsBelongToGoodCatalog(GiSessionId, iObjectId)
 
                     Next
 
@@ -445,7 +445,7 @@ Partial Public Class M_Form
 
         End If
         ' Column 5 is the Sélection checkbox column of NSETLIST_DGV.
-        With NSETLIST_DGV.Item(5, e.RowIndex)
+        With NSETLIST_DGV.Item(DGV_COL_SEL_SET, e.RowIndex)
             TmpValue = .Value
             If TmpValue = True Then
                 .Value = False
@@ -469,10 +469,10 @@ Partial Public Class M_Form
             End If
 
             If j = e.RowIndex Then
-                NSETLIST_DGV.Item(5, j).Value = True
+                NSETLIST_DGV.Item(DGV_COL_SEL_SET, j).Value = True
 
             Else
-                NSETLIST_DGV.Item(5, j).Value = False
+                NSETLIST_DGV.Item(DGV_COL_SEL_SET, j).Value = False
             End If
         Next
 
@@ -480,7 +480,7 @@ Partial Public Class M_Form
 
         If ResetSelection = True Then
 
-            NSETLIST_DGV.Item(5, e.RowIndex).Value = True
+            NSETLIST_DGV.Item(DGV_COL_SEL_SET, e.RowIndex).Value = True
 
             Refresh()
 
@@ -492,7 +492,7 @@ Partial Public Class M_Form
             GiRowChg = e.RowIndex
             ' Column 6 is the hidden Index column. The set index is read from it rather than taken
             ' from the row position, because the two can differ.
-            GiRowChgSel = CInt(NSETLIST_DGV.Item(6, GiRowChg).Value)
+            GiRowChgSel = CInt(NSETLIST_DGV.Item(DGV_COL_ID_SET, GiRowChg).Value)
             GiRowChgSelTmp = e.RowIndex
 
         End If
