@@ -673,7 +673,7 @@ Public Class Plugin
     Public Function GetSetScnAccessorieValuePrice(ByVal iCallParamsBlock As Integer) As Boolean
 
         'Get de la valeur quincaillerie.
-        Dim sKitchenValueSet As String = ""
+        Dim sAccessorieValueSet As String = ""
 
         Dim oAppli As Object = CreateObject("KDSDK.Appli")
         Dim oScene As Object = CreateObject("KDSDK.Scene")
@@ -684,9 +684,9 @@ Public Class Plugin
             Return False
         End If
 
-        sKitchenValueSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetScnAccessorieValuePrice")
+        sAccessorieValueSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetScnAccessorieValuePrice")
 
-        Call ConvertOrNothing(iSessionId, oAppli, sKitchenValueSet)
+        Call ConvertOrNothing(iSessionId, oAppli, sAccessorieValueSet)
 
         GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
         oAppli = Nothing
@@ -697,7 +697,7 @@ Public Class Plugin
     Public Function GetSetScnAccessorieValuePoint(ByVal iCallParamsBlock As Integer) As Boolean
 
         'Get de la valeur quincaillerie.
-        Dim sKitchenPointSet As String = ""
+        Dim sAccessoriePointSet As String = ""
 
         Dim oAppli As Object = CreateObject("KDSDK.Appli")
         Dim oScene As Object = CreateObject("KDSDK.Scene")
@@ -708,9 +708,9 @@ Public Class Plugin
             Return False
         End If
 
-        sKitchenPointSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetScnAccessorieValuePoint")
+        sAccessoriePointSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetScnAccessorieValuePoint")
 
-        Call ConvertOrNothing(iSessionId, oAppli, sKitchenPointSet)
+        Call ConvertOrNothing(iSessionId, oAppli, sAccessoriePointSet)
 
         GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
         oAppli = Nothing
@@ -724,7 +724,7 @@ Public Class Plugin
     Public Function GetSetBlocAccessorieValuePrice(ByVal iCallParamsBlock As Integer) As Boolean
 
         'Get de la valeur quincaillerie.
-        Dim sKitchenValueSet As String = ""
+        Dim sAccessorieValueSet As String = ""
 
         Dim oAppli As Object = CreateObject("KDSDK.Appli")
         Dim oScene As Object = CreateObject("KDSDK.Scene")
@@ -735,9 +735,9 @@ Public Class Plugin
             Return False
         End If
 
-        sKitchenValueSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetBlocAccessorieValuePrice")
+        sAccessorieValueSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetBlocAccessorieValuePrice")
 
-        Call ConvertOrNothing(iSessionId, oAppli, sKitchenValueSet)
+        Call ConvertOrNothing(iSessionId, oAppli, sAccessorieValueSet)
 
         GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
         oAppli = Nothing
@@ -748,7 +748,7 @@ Public Class Plugin
     Public Function GetSetBlocAccessorieValuePoint(ByVal iCallParamsBlock As Integer) As Boolean
 
         'Get de la valeur quincaillerie.
-        Dim sKitchenPointSet As String = ""
+        Dim sAccessoriePointSet As String = ""
 
         Dim oAppli As Object = CreateObject("KDSDK.Appli")
         Dim oScene As Object = CreateObject("KDSDK.Scene")
@@ -759,9 +759,9 @@ Public Class Plugin
             Return False
         End If
 
-        sKitchenPointSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetBlocAccessorieValuePoint")
+        sAccessoriePointSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetBlocAccessorieValuePoint")
 
-        Call ConvertOrNothing(iSessionId, oAppli, sKitchenPointSet)
+        Call ConvertOrNothing(iSessionId, oAppli, sAccessoriePointSet)
 
         GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
         oAppli = Nothing
@@ -775,7 +775,7 @@ Public Class Plugin
     Public Function GetSetAccessoriePlusValuePrice(ByVal iCallParamsBlock As Integer) As Boolean
 
         'Ajoute d'une remise sur meuble + quincaillerie + Accessoire.
-        Dim sKitchenValueSet As String = ""
+        Dim sAccessorieValueSet As String = ""
 
         Dim oAppli As Object = CreateObject("KDSDK.Appli")
         Dim oScene As Object = CreateObject("KDSDK.Scene")
@@ -786,9 +786,9 @@ Public Class Plugin
             Return False
         End If
 
-        sKitchenValueSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetAccessoriePlusValuePrice")
+        sAccessorieValueSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetAccessoriePlusValuePrice")
 
-        Call ConvertOrNothing(iSessionId, oAppli, sKitchenValueSet)
+        Call ConvertOrNothing(iSessionId, oAppli, sAccessorieValueSet)
 
         GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
         oAppli = Nothing
@@ -800,7 +800,7 @@ Public Class Plugin
     Public Function GetSetAccessoriePlusValuePoint(ByVal iCallParamsBlock As Integer) As Boolean
 
         'Ajoute d'une remise sur meuble + quincaillerie + Accessoire.
-        Dim sKitchenPointSet As String = ""
+        Dim sAccessoriePointSet As String = ""
 
         Dim oAppli As Object = CreateObject("KDSDK.Appli")
         Dim oScene As Object = CreateObject("KDSDK.Scene")
@@ -811,9 +811,9 @@ Public Class Plugin
             Return False
         End If
 
-        sKitchenPointSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetAccessoriePlusValuePoint")
+        sAccessoriePointSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetAccessoriePlusValuePoint")
 
-        Call ConvertOrNothing(iSessionId, oAppli, sKitchenPointSet)
+        Call ConvertOrNothing(iSessionId, oAppli, sAccessoriePointSet)
 
         GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
         oAppli = Nothing
@@ -853,7 +853,7 @@ Public Class Plugin
     End Function
     Public Function GetSetWorkTopPlusValue(ByVal iCallParamsBlock As Integer) As Boolean
 
-        Dim sKitchenValueSet As String = ""
+        Dim sWorkTopValueSet As String = ""
 
         Dim oAppli As Object = CreateObject("KDSDK.Appli")
         Dim oScene As Object = CreateObject("KDSDK.Scene")
@@ -864,10 +864,10 @@ Public Class Plugin
             Return False
         End If
 
-        sKitchenValueSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetWorkTopPlusValue")
+        sWorkTopValueSet = oScene.SceneGetCustomInfo(iSessionId, "KeySetWorkTopPlusValue")
 
         ' bWtop is True only here.
-        Call ConvertOrNothingEuro(iSessionId, oAppli, sKitchenValueSet, True)
+        Call ConvertOrNothingEuro(iSessionId, oAppli, sWorkTopValueSet, True)
 
         GlobalVariables.GbOk = oAppli.EndSession(iSessionId)
         oAppli = Nothing
@@ -1164,13 +1164,13 @@ Public Class Plugin
     ''' </summary>
     Public Sub GetOldToNewInfoKey(ByVal infoOldKey As String, ByVal infoNewKey As String, ByVal oScene As Object, ByVal iSessionId As Integer)
 
-        Dim sTempData As String
+        Dim sOldValue As String
         Dim bReturn As Boolean = False
 
-        sTempData = oScene.SceneGetCustomInfo(iSessionId, infoOldKey)
+        sOldValue = oScene.SceneGetCustomInfo(iSessionId, infoOldKey)
 
-        If String.IsNullOrEmpty(sTempData) = False Then
-            bReturn = oScene.SceneSetCustomInfo(iSessionId, sTempData, infoNewKey)
+        If String.IsNullOrEmpty(sOldValue) = False Then
+            bReturn = oScene.SceneSetCustomInfo(iSessionId, sOldValue, infoNewKey)
             ' Clearing the old key means the migration happens once. Later calls find it empty and
             ' leave the new key untouched.
             bReturn = oScene.SceneSetCustomInfo(iSessionId, Nothing, infoOldKey)
