@@ -94,7 +94,7 @@ Module TranslateFunction
             ' Names already in column 0 of the grid are not added again. The grid should be loaded
             ' first, or every name becomes a new row.
             For i = 0 To GfTslForm.Translate_DGV.RowCount - 1
-                If (GfTslForm.Translate_DGV.Item(0, i).Value = sTxt) Then
+                If (GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, i).Value = sTxt) Then
                     ' bExistTxt lives at module level, so it must be reset to False (done in the
                     ' Else) before the next name is checked.
                     bExistTxt = True
@@ -105,9 +105,9 @@ Module TranslateFunction
             If (bExistTxt = False) Then
                 GfTslForm.Translate_DGV.Rows.Add(1)
                 'Control to Translate
-                GfTslForm.Translate_DGV.Item(0, GfTslForm.Translate_DGV.RowCount - 1).Value = sTxt
+                GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, GfTslForm.Translate_DGV.RowCount - 1).Value = sTxt
                 'Txt to translate
-                GfTslForm.Translate_DGV.Item(1, GfTslForm.Translate_DGV.RowCount - 1).Value = sListTxtMainForm(sListObjectToTranslate.IndexOf(sTxt))
+                GfTslForm.Translate_DGV.Item(COL_DGV_LNG_FRA, GfTslForm.Translate_DGV.RowCount - 1).Value = sListTxtMainForm(sListObjectToTranslate.IndexOf(sTxt))
             Else
                 bExistTxt = False
             End If
@@ -243,7 +243,7 @@ Module TranslateFunction
         ' translated.
         For Each control As System.Windows.Forms.Control In GfForm.Controls
             For i = 0 To GfTslForm.Translate_DGV.RowCount - 1
-                sOtt = GfTslForm.Translate_DGV.Item(0, i).Value
+                sOtt = GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, i).Value
                 'Control MainForm
                 'Si DGV ....
                 If (control.Name.EndsWith("_DGV") Or
@@ -270,7 +270,7 @@ Module TranslateFunction
             If (control.HasChildren) Then
                 For Each control2 As System.Windows.Forms.Control In control.Controls
                     For i = 0 To GfTslForm.Translate_DGV.RowCount - 1
-                        sOtt = GfTslForm.Translate_DGV.Item(0, i).Value
+                        sOtt = GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, i).Value
                         'Control MainForm
                         'Si DGV ....
                         If (control2.Name.EndsWith("_DGV") Or
@@ -291,7 +291,7 @@ Module TranslateFunction
                     If (control2.HasChildren) Then
                         For Each control3 As System.Windows.Forms.Control In control2.Controls
                             For i = 0 To GfTslForm.Translate_DGV.RowCount - 1
-                                sOtt = GfTslForm.Translate_DGV.Item(0, i).Value
+                                sOtt = GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, i).Value
                                 'Control MainForm
                                 'Si DGV ....
                                 If (control3.Name.EndsWith("_DGV") Or
@@ -312,7 +312,7 @@ Module TranslateFunction
                             If (control3.HasChildren) Then
                                 For Each control4 As System.Windows.Forms.Control In control3.Controls
                                     For i = 0 To GfTslForm.Translate_DGV.RowCount - 1
-                                        sOtt = GfTslForm.Translate_DGV.Item(0, i).Value
+                                        sOtt = GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, i).Value
                                         'Control MainForm
                                         'Si DGV ....
                                         If (control4.Name.EndsWith("_DGV") Or
@@ -333,7 +333,7 @@ Module TranslateFunction
                                     If (control4.HasChildren) Then
                                         For Each control5 As System.Windows.Forms.Control In control4.Controls
                                             For i = 0 To GfTslForm.Translate_DGV.RowCount - 1
-                                                sOtt = GfTslForm.Translate_DGV.Item(0, i).Value
+                                                sOtt = GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, i).Value
                                                 'Control MainForm
                                                 'Si DGV ....
                                                 If (control5.Name.EndsWith("_DGV") Or
@@ -354,7 +354,7 @@ Module TranslateFunction
                                             If (control5.HasChildren) Then
                                                 For Each control6 As System.Windows.Forms.Control In control5.Controls
                                                     For i = 0 To GfTslForm.Translate_DGV.RowCount - 1
-                                                        sOtt = GfTslForm.Translate_DGV.Item(0, i).Value
+                                                        sOtt = GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, i).Value
                                                         'Control MainForm
                                                         'Si DGV ....
                                                         If (control6.Name.EndsWith("_DGV") Or
@@ -388,7 +388,7 @@ Module TranslateFunction
         ' The settings form gets only name matching; its grid headers are not translated here.
         For Each control As System.Windows.Forms.Control In GfSGForm.Controls
             For i = 0 To GfTslForm.Translate_DGV.RowCount - 1
-                sOtt = GfTslForm.Translate_DGV.Item(0, i).Value
+                sOtt = GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, i).Value
                 'Control SettingForm
                 If (control.Name = sOtt) Then
                     control.Text = GfTslForm.Translate_DGV.Item(GColForTranslate, i).Value
@@ -399,7 +399,7 @@ Module TranslateFunction
             If (control.HasChildren) Then
                 For Each control2 As System.Windows.Forms.Control In control.Controls
                     For i = 0 To GfTslForm.Translate_DGV.RowCount - 1
-                        sOtt = GfTslForm.Translate_DGV.Item(0, i).Value
+                        sOtt = GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, i).Value
                         'Control SettingForm
                         If (control2.Name = sOtt) Then
                             control2.Text = GfTslForm.Translate_DGV.Item(GColForTranslate, i).Value
@@ -409,7 +409,7 @@ Module TranslateFunction
                     If (control2.HasChildren) Then
                         For Each control3 As System.Windows.Forms.Control In control2.Controls
                             For i = 0 To GfTslForm.Translate_DGV.RowCount - 1
-                                sOtt = GfTslForm.Translate_DGV.Item(0, i).Value
+                                sOtt = GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, i).Value
                                 'Control SettingForm
                                 If (control3.Name = sOtt) Then
                                     control3.Text = GfTslForm.Translate_DGV.Item(GColForTranslate, i).Value
@@ -419,7 +419,7 @@ Module TranslateFunction
                             If (control3.HasChildren) Then
                                 For Each control4 As System.Windows.Forms.Control In control3.Controls
                                     For i = 0 To GfTslForm.Translate_DGV.RowCount - 1
-                                        sOtt = GfTslForm.Translate_DGV.Item(0, i).Value
+                                        sOtt = GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, i).Value
                                         'Control SettingForm
                                         If (control4.Name = sOtt) Then
                                             control4.Text = GfTslForm.Translate_DGV.Item(GColForTranslate, i).Value
@@ -429,7 +429,7 @@ Module TranslateFunction
                                     If (control4.HasChildren) Then
                                         For Each control5 As System.Windows.Forms.Control In control4.Controls
                                             For i = 0 To GfTslForm.Translate_DGV.RowCount - 1
-                                                sOtt = GfTslForm.Translate_DGV.Item(0, i).Value
+                                                sOtt = GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, i).Value
                                                 'Control SettingForm
                                                 If (control5.Name = sOtt) Then
                                                     control5.Text = GfTslForm.Translate_DGV.Item(GColForTranslate, i).Value
@@ -439,7 +439,7 @@ Module TranslateFunction
                                             If (control5.HasChildren) Then
                                                 For Each control6 As System.Windows.Forms.Control In control5.Controls
                                                     For i = 0 To GfTslForm.Translate_DGV.RowCount - 1
-                                                        sOtt = GfTslForm.Translate_DGV.Item(0, i).Value
+                                                        sOtt = GfTslForm.Translate_DGV.Item(COL_DGV_LNG_OTT, i).Value
                                                         'Control SettingForm
                                                         If (control6.Name = sOtt) Then
                                                             control6.Text = GfTslForm.Translate_DGV.Item(GColForTranslate, i).Value
@@ -471,13 +471,13 @@ Module TranslateFunction
             sNameColumnLng = DGVControl.Columns(j).HeaderCell.Value
             ' A header is matched only while it still holds the column 1 text of row i. Once
             ' replaced by another column's text, it no longer matches that row.
-            If (DGVControl.Columns(j).HeaderCell.Value = GfTslForm.Translate_DGV.Item(1, i).Value) Then
+            If (DGVControl.Columns(j).HeaderCell.Value = GfTslForm.Translate_DGV.Item(COL_DGV_LNG_FRA, i).Value) Then
                 DGVControl.Columns(j).HeaderCell.Value = GfTslForm.Translate_DGV.Item(GColForTranslate, i).Value
             End If
         Next
         ' This runs on every call, so for each grid control it runs once per row of the
         ' translation grid.
-        Call DimTheLineDGVAndNameWG2()
+        DimTheLineDGVAndNameWG2()
     End Sub
 
     ''' <summary>
