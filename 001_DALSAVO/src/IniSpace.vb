@@ -173,7 +173,7 @@ Public Class Parameter
     End Sub
 
     Public Sub GetOldToNewInfoKey()
-        Dim lbyteAnswer As Boolean = False
+        Dim lbAnswer As Boolean = False
         Dim lsOldValue As String
         ' Reads through the property rather than the field, so a key set through InfoOldKey after
         ' construction is the one used on the next call.
@@ -183,11 +183,11 @@ Public Class Parameter
         If Not String.IsNullOrEmpty(lsOldValue) Then
             ' SceneSetCustomInfo takes the value before the key, the reverse of the read call
             ' above. Swapping them would store the key name as the value.
-            lbyteAnswer = GoScene.SceneSetCustomInfo(GiSessionId, lsOldValue, InfoNewKey)
+            lbAnswer = GoScene.SceneSetCustomInfo(GiSessionId, lsOldValue, InfoNewKey)
             ' Clearing runs only after the copy, so the old value is still in the design while the
             ' new key is written. Both results are dropped, so the old key is cleared even if the
             ' copy did not take.
-            lbyteAnswer = GoScene.SceneSetCustomInfo(GiSessionId, Nothing, InfoOldKey)
+            lbAnswer = GoScene.SceneSetCustomInfo(GiSessionId, Nothing, InfoOldKey)
         End If
     End Sub
 
