@@ -54,7 +54,7 @@ Module GlobalVariables
     ''' These are typed as Object, so calls through them are late-bound and are resolved only at run
     ''' time.
     ''' </summary>
-    Public GoAppli As System.Object = Nothing
+    Public GoAppli As Object = Nothing
     Public GoScene As Object = Nothing
     Public GoCatalog As Object = Nothing
     Public GiSessionId As Integer = 0
