@@ -57,25 +57,25 @@ Public Class Plugin
             ' GColForTranslate selects the translation column for the chosen language. Any
             ' language not listed falls back to English, column 2.
             If GlobalVariables.GLanguage = "FRA" Then
-                GlobalVariables.GColForTranslate = 1
+                GlobalVariables.GColForTranslate = GlobalVariables.COL_DGV_LNG_FRA
                 GlobalVariables.GbOk = GlobalVariables.GoAppli.InsertMenuItem(GlobalVariables.GiSessionId, "Calcul de prix des sets", 2, 66, "Insitu.jpg", 8, 12, "DALSAVO.dll", "Plugin", "Main")
             ElseIf GlobalVariables.GLanguage = "ESP" Then
-                GlobalVariables.GColForTranslate = 6
+                GlobalVariables.GColForTranslate = GlobalVariables.COL_DGV_LNG_ESP
                 GlobalVariables.GbOk = GlobalVariables.GoAppli.InsertMenuItem(GlobalVariables.GiSessionId, "Cálculo de precios para bloque", 2, 66, "Insitu.jpg", 8, 12, "DALSAVO.dll", "Plugin", "Main")
             ElseIf GlobalVariables.GLanguage = "ENG" Then
-                GlobalVariables.GColForTranslate = 2
+                GlobalVariables.GColForTranslate = GlobalVariables.COL_DGV_LNG_ENG
                 GlobalVariables.GbOk = GlobalVariables.GoAppli.InsertMenuItem(GlobalVariables.GiSessionId, "Calculating set price", 2, 66, "Insitu.jpg", 8, 12, "DALSAVO.dll", "Plugin", "Main")
             ElseIf GlobalVariables.GLanguage = "DEU" Then
-                GlobalVariables.GColForTranslate = 3
+                GlobalVariables.GColForTranslate = GlobalVariables.COL_DGV_LNG_DEU
                 GlobalVariables.GbOk = GlobalVariables.GoAppli.InsertMenuItem(GlobalVariables.GiSessionId, "Berechnung Ppeis", 2, 66, "Insitu.jpg", 8, 12, "DALSAVO.dll", "Plugin", "Main")
             ElseIf GlobalVariables.GLanguage = "HUN" Then
-                GlobalVariables.GColForTranslate = 21
+                GlobalVariables.GColForTranslate = GlobalVariables.COL_DGV_LNG_HUN
                 GlobalVariables.GbOk = GlobalVariables.GoAppli.InsertMenuItem(GlobalVariables.GiSessionId, "Blokk ár számítása", 2, 66, "Insitu.jpg", 8, 12, "DALSAVO.dll", "Plugin", "Main")
             ElseIf GlobalVariables.GLanguage = "ROM" Then
-                GlobalVariables.GColForTranslate = 24
+                GlobalVariables.GColForTranslate = GlobalVariables.COL_DGV_LNG_ROM
                 GlobalVariables.GbOk = GlobalVariables.GoAppli.InsertMenuItem(GlobalVariables.GiSessionId, "Calculul preţului setului", 2, 66, "Insitu.jpg", 8, 12, "DALSAVO.dll", "Plugin", "Main")
             Else
-                GlobalVariables.GColForTranslate = 2
+                GlobalVariables.GColForTranslate = GlobalVariables.COL_DGV_LNG_ENG
                 GlobalVariables.GbOk = GlobalVariables.GoAppli.InsertMenuItem(GlobalVariables.GiSessionId, "Calculating Set price", 2, 66, "Insitu.jpg", 8, 12, "DALSAVO.dll", "Plugin", "Main")
             End If
             ' Both branches return True, so a session that cannot start is reported to the user
