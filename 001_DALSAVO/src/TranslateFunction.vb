@@ -42,7 +42,6 @@ Module TranslateFunction
         Dim sHeaderTextBegin As String = ".HeaderText = "
         Dim sLineSplitted() As String
         Dim sName() As String
-        Dim sTxtToReplace As String = ""
 
         'Lecture des fichiers texte
         sFileMainForm = System.IO.File.ReadAllLines(INIRead(SpaceIni.PathName.Dir, "BlockSets", "TranslateMainForm", sPathFileTextMainForm))
@@ -195,7 +194,6 @@ Module TranslateFunction
     Public Sub SaveTextDGVinCSV()
         Dim sLine As String
         Dim sLLines As New List(Of String)
-        Dim sLTxtLine() As String = {}
 
         sLLines.Clear()
 
