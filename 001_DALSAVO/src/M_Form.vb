@@ -33,10 +33,9 @@ Partial Public Class M_Form
 
     End Sub
     Public Sub OpenFileDialog1_FileOk(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk
-        Dim sTmpFileName As String = OpenFileDialog1.FileName
         ' Only the file name after the last backslash or slash is kept and written to the INI,
         ' e.g. "...\Lists\Tarif.csv" or ".../Lists/Tarif.csv" gives "Tarif.csv".
-        Dim res() As String = sTmpFileName.Split("\"c, "/"c)
+        Dim res() As String = OpenFileDialog1.FileName.Split("\"c, "/"c)
         GsFileNameSetCsv = res(res.Length - 1)
         GsSupplierName = FindSupplierNameInCSVFile()
         INIWrite(PathName.Dir, "BlockSets", "Open", GsFileNameSetCsv)
