@@ -18,13 +18,13 @@ Public Class Plugin
         End Set
     End Property
 
-    Dim _generiksupplierident As String
-    Public Property generikSupplierIdent() As String
+    Dim _genericsupplierident As String
+    Public Property GenericSupplierIdent() As String
         Get
-            Return _generiksupplierident
+            Return _genericsupplierident
         End Get
         Set(value As String)
-            _generiksupplierident = value
+            _genericsupplierident = value
         End Set
     End Property
 
@@ -265,11 +265,11 @@ Public Class Plugin
         Dim oAppli As Object = CreateObject("KDSDK.Appli")
         Dim oScene As Object = CreateObject("KDSDK.Scene")
         Dim iSessionId As Integer = oAppli.StartSessionFromCallParams(iCallParamsBlock)
-        ' The identification is stored in generikSupplierIdent and then checked with IsOrdered to
+        ' The identification is stored in GenericSupplierIdent and then checked with IsOrdered to
         ' decide whether a set is placed.
-        generikSupplierIdent = supplier.GetIdentificationFromSupplierAcceptBlockSet()
+        GenericSupplierIdent = supplier.GetIdentificationFromSupplierAcceptBlockSet()
 
-        If supplier.IsOrdered(generikSupplierIdent) = True Then
+        If supplier.IsOrdered(GenericSupplierIdent) = True Then
 
             ' Only the part of the reference before a separator is sent to the host.
             sSetRef = oScene.SceneGetCustomInfo(iSessionId, "KeySetCode")

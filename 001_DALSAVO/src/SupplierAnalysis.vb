@@ -211,14 +211,14 @@ Public Class SupplierAnalysis
     ''' <summary>
     ''' Check if the suppliersident is order
     ''' </summary>
-    ''' <param name="generikSupplierIdent">genereic SupplierIdenttification</param>
+    ''' <param name="genericSupplierIdent">generic supplier identification</param>
     ''' <returns>Return true if the supplier is order otherwise return false</returns>
-    Public Function IsOrdered(generikSupplierIdent As String) As Boolean
+    Public Function IsOrdered(genericSupplierIdent As String) As Boolean
         ' Ranks start at 1. Returns True at the first object of the given supplier marked to be
         ' ordered, and False when none is or the scene holds no objects.
         For i As Long = 1 To GetSceneObjectsNb()
             If Not String.IsNullOrEmpty(ObjectIdFromRank(i)) And Not String.IsNullOrEmpty(IdentificationFromObjectId(ObjectIdFromRank(i))) Then
-                If IdentificationFromObjectId(ObjectIdFromRank(i)) = generikSupplierIdent And ArticleIsOrder(ObjectIdFromRank(i)) Then
+                If IdentificationFromObjectId(ObjectIdFromRank(i)) = genericSupplierIdent And ArticleIsOrder(ObjectIdFromRank(i)) Then
                     Return True
                 End If
             End If
