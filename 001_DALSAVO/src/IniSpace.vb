@@ -258,11 +258,7 @@ Public Class Parameter
     Public Const KeySet_BlocAccessorieValuePrice As String = "KeySetBlocAccessorieValuePrice"
     Public Const KeySet_BlocAccessorieValuePoint As String = "KeySetBlocAccessorieValuePoint"
     Public Const KeySet_AccessoriePlusValuePrice As String = "KeySetAccessoriePlusValuePrice"
-    ''' <summary>
-    ''' This constant's name differs from its neighbours, but its stored string follows the same
-    ''' pattern. Callers depend on the name, and saved data depends on the string.
-    ''' </summary>
-    Public Const GKeySet_tAccessoriePlusValuePoint As String = "KeySetAccessoriePlusValuePoint"
+    Public Const KeySet_AccessoriePlusValuePoint As String = "KeySetAccessoriePlusValuePoint"
 
 
     ''' <summary>
