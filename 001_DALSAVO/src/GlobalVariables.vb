@@ -4,7 +4,7 @@
 ''' </summary>
 Module GlobalVariables
     ' DEBUG to delete to switch back in not DEBUG mode
-    Public GdDebugPath As Boolean = False
+    Public GbDebugPath As Boolean = False
     Public GbDebugPrice As Boolean = False
     Public GbDebugCoefTVA As Boolean = False
     Public GbDebugAll As Boolean = False
@@ -143,12 +143,12 @@ Module GlobalVariables
     '==========================================================================================
 
     ' Point Values
-    Public GsPointValueKit As String = 0
-    Public GsPointValueApp As String = 0
-    Public GsPointValueAcc As String = 0
-    Public GsPointValueKitSave As String = 0
-    Public GsPointValueAppSave As String = 0
-    Public GsPointValueAccSave As String = 0
+    Public GsPointValueKit As String = "0"
+    Public GsPointValueApp As String = "0"
+    Public GsPointValueAcc As String = "0"
+    Public GsPointValueKitSave As String = "0"
+    Public GsPointValueAppSave As String = "0"
+    Public GsPointValueAccSave As String = "0"
 
     '==========================================================================================
     '   COUNT POINTS
@@ -284,7 +284,7 @@ Module GlobalVariables
     '==============================
     ' DALSAVO UPDATE 20180308
     '==============================
-    Public GsSupplierId As String = 0
+    Public GsSupplierId As String = "0"
     Public GsSupplierName As String = ""
 
     Public GsFileNameSetCsv As String

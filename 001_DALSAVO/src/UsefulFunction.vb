@@ -213,8 +213,8 @@ Partial Module UsefulFunction
             TestPath = Path.GetDirectoryName(TestPath)
         Next
 
-        If GdDebugPath Then
-            MsgBox("GetCurrentInsituPath: " & sCurrentLocalPath, , "GdDebugPath")
+        If GbDebugPath Then
+            MsgBox("GetCurrentInsituPath: " & sCurrentLocalPath, , "GbDebugPath")
         End If
 
         Return sCurrentLocalPath
