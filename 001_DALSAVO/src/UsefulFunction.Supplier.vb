@@ -23,34 +23,34 @@ Partial Module UsefulFunction
         ' Only Impuls and Pino show and check the WT set box with 5 grid rows. Every other id,
         ' including "00" and unknown ones, hides it and uses 4 rows.
         Select Case sSupplierId
-            Case "68"
+            Case CODE_SUPPLIER_SC
                 sRetour = "Schuller"
                 NEnableWTSetAndRowNumberNGDS(False, 4)
-            Case "35"
+            Case CODE_SUPPLIER_NB
                 sRetour = "Nobilia"
                 NEnableWTSetAndRowNumberNGDS(False, 4)
-            Case "85"
+            Case CODE_SUPPLIER_BF
                 sRetour = "Bauformat"
                 NEnableWTSetAndRowNumberNGDS(False, 4)
-            Case "127"
+            Case CODE_SUPPLIER_BG
                 sRetour = "Burger"
                 NEnableWTSetAndRowNumberNGDS(False, 4)
-            Case "71"
+            Case CODE_SUPPLIER_HC
                 sRetour = "Hacker"
                 NEnableWTSetAndRowNumberNGDS(False, 4)
-            Case "89"
+            Case CODE_SUPPLIER_IM
                 sRetour = "Impuls"
                 NEnableWTSetAndRowNumberNGDS(True, 5)
-            Case "164"
+            Case CODE_SUPPLIER_PI
                 sRetour = "Pino"
                 NEnableWTSetAndRowNumberNGDS(True, 5)
-            Case "52"
+            Case CODE_SUPPLIER_WE
                 sRetour = "Wellmann"
                 NEnableWTSetAndRowNumberNGDS(False, 4)
-            Case "2"
+            Case CODE_SUPPLIER_AL
                 sRetour = "Alno"
                 NEnableWTSetAndRowNumberNGDS(False, 4)
-            Case "48"
+            Case CODE_SUPPLIER_NO
                 sRetour = "Nolte"
                 NEnableWTSetAndRowNumberNGDS(False, 4)
             Case Else
@@ -136,27 +136,27 @@ Partial Module UsefulFunction
             ' case-sensitive. "NOBILIA_X" gives "35", while "Nobilia_X" gives "".
             Select Case arr(0)
                 Case "SCHULLER"
-                    Return "68"
+                    Return CODE_SUPPLIER_SC
                 Case "NOBILIA"
-                    Return "35"
+                    Return CODE_SUPPLIER_NB
                 Case "BAUFORMAT"
-                    Return "85"
+                    Return CODE_SUPPLIER_BF
                 Case "BURGER"
-                    Return "127"
+                    Return CODE_SUPPLIER_BG
                 Case "HACKER"
-                    Return "71"
+                    Return CODE_SUPPLIER_HC
                 Case "IMPULS"
-                    Return "89"
+                    Return CODE_SUPPLIER_IM
                 Case "PINO"
-                    Return "164"
+                    Return CODE_SUPPLIER_PI
                 Case "WELLMANN"
-                    Return "52"
+                    Return CODE_SUPPLIER_WE
                 Case "ALNO"
-                    Return "2"
+                    Return CODE_SUPPLIER_AL
                 Case "NOLTE"
-                    Return "48"
+                    Return CODE_SUPPLIER_NO
                 Case "STUDIO DESIGN"
-                    Return "00"
+                    Return CODE_SUPPLIER_SD
                 Case Else
                     Return ""
             End Select
@@ -177,25 +177,25 @@ Partial Module UsefulFunction
             ' through this path even though the name lookup knows it.
             Select Case Code
                 Case "SCCU", "SCEL"
-                    Return "68"
+                    Return CODE_SUPPLIER_SC
                 Case "NBCU", "NBEL", "NBAC"
-                    Return "35"
+                    Return CODE_SUPPLIER_NB
                 Case "BCCU"
-                    Return "85"
+                    Return CODE_SUPPLIER_BF
                 Case "BGCU"
-                    Return "127"
+                    Return CODE_SUPPLIER_BG
                 Case "HCCU", "HAEG"
-                    Return "71"
+                    Return CODE_SUPPLIER_HC
                 Case "INCU", "IMCU"
-                    Return "89"
+                    Return CODE_SUPPLIER_IM
                 Case "PICU"
-                    Return "164"
+                    Return CODE_SUPPLIER_PI
                 Case "WECU"
-                    Return "52"
+                    Return CODE_SUPPLIER_WE
                 Case "NOCO"
-                    Return "48"
+                    Return CODE_SUPPLIER_NO
                 Case "SDCU", "SDEL", "SDAC"
-                    Return "00"
+                    Return CODE_SUPPLIER_SD
                 Case Else
                     Return ""
             End Select
@@ -251,50 +251,50 @@ Partial Module UsefulFunction
             ' the matching object, or of the last one examined.
             GlobalVariables.GsSupplierId = RetrieveTheSupplierIdPerCode(sCatCodeObj)
             Select Case GlobalVariables.GsSupplierId
-                Case "68"
+                Case CODE_SUPPLIER_SC
                     sRefSupplierName = "SCHULLER"
                     sRefSupplierKitName = "SCHULLER"
                     sRefSupplierAppName = "SCHULLER"
                     sRefSupplierAccName = "SCHULLER"
 
-                Case "35"
+                Case CODE_SUPPLIER_NB
 
                     sRefSupplierName = "NOBILIA"
                     sRefSupplierKitName = "NOBILIA"
                     sRefSupplierAppName = "NOBILIA"
                     sRefSupplierAccName = "NOBILIA"
-                Case "85"
+                Case CODE_SUPPLIER_BF
 
                     sRefSupplierName = "BAUFORMAT"
                     sRefSupplierKitName = "BAUFORMAT"
                     sRefSupplierAppName = "BAUFORMAT"
                     sRefSupplierAccName = "BAUFORMAT"
 
-                Case "127"
+                Case CODE_SUPPLIER_BG
                     sRefSupplierName = "BURGER"
                     sRefSupplierKitName = "BURGER"
                     sRefSupplierAppName = "BURGER"
                     sRefSupplierAccName = "BURGER"
 
-                Case "71"
+                Case CODE_SUPPLIER_HC
                     sRefSupplierName = "HACKER"
                     sRefSupplierKitName = "HACKER"
                     sRefSupplierAppName = "HACKER"
                     sRefSupplierAccName = "HACKER"
 
-                Case "89"
+                Case CODE_SUPPLIER_IM
                     sRefSupplierName = "IMPULS"
                     sRefSupplierKitName = "IMPULS"
                     sRefSupplierAppName = "IMPULS"
                     sRefSupplierAccName = "IMPULS"
 
-                Case "164"
+                Case CODE_SUPPLIER_PI
                     sRefSupplierName = "PINO"
                     sRefSupplierKitName = "PINO"
                     sRefSupplierAppName = "PINO"
                     sRefSupplierAccName = "PINO"
 
-                Case "52"
+                Case CODE_SUPPLIER_WE
                     sRefSupplierName = "WELLMANN"
                     sRefSupplierKitName = "WELLMANN"
                     sRefSupplierAppName = "WELLMANN"
@@ -302,13 +302,13 @@ Partial Module UsefulFunction
 
                 ' For Nolte, the kit and accessory names use "NOLTE ECO" while the main and
                 ' appliance names stay "NOLTE".
-                Case "48"
+                Case CODE_SUPPLIER_NO
                     sRefSupplierName = "NOLTE"
                     sRefSupplierKitName = "NOLTE ECO"
                     sRefSupplierAppName = "NOLTE"
                     sRefSupplierAccName = "NOLTE ECO"
 
-                Case "00"
+                Case CODE_SUPPLIER_SD
                     sRefSupplierName = "STUDIO DESIGN"
                     sRefSupplierKitName = "STUDIO DESIGN"
                     sRefSupplierAppName = "STUDIO DESIGN"
