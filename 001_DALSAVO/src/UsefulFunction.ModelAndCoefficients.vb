@@ -1,5 +1,5 @@
-Module UsefulFunction
-    'Cste Object Info
+Partial Module UsefulFunction
+    'Cste CSV
     Private Const CSV_COL_WORKTOP_PRICE_SET As Integer = 11
     Private Const CSV_NB_OF_COLUMN As Integer = 13
 
@@ -84,7 +84,7 @@ Module UsefulFunction
                     GlobalVariables.GsGP = sNbGP
                     GlobalVariables.GsCMP = sRefMPrice
                     Select Case GlobalVariables.GsSupplierId
-                        Case "52"
+                        Case CODE_SUPPLIER_WE
                             'On supprime le 'K devant le nom de la CMP ..
                             If Char.IsLetter(GlobalVariables.GsCMP, 0) = True Then
                                 ' Mid is 1-based, so this drops the first character, e.g. "K123"
