@@ -15,7 +15,7 @@ Public Class CharTool
     Public Const Pipe As Char = Chr(124)
     Public Const Lf As Char = Chr(10)
     Public Const Tab As Char = Chr(9)
-    Public Const SemiColumn As Char = Chr(59)
+    Public Const Semicolon As Char = Chr(59)
     Public Const Dot As Char = Chr(46)
     Public Const Comma As Char = Chr(44)
     Public Const OpenBrace As Char = Chr(40)
@@ -23,7 +23,7 @@ Public Class CharTool
     Public Const SimpleQuote As Char = Chr(39)
     Public Const DoubleQuote As Char = Chr(34)
     Public Const Ampersand As Char = Chr(38)
-    Public Const Slatch As Char = Chr(47)
-    Public Const BackSlatch As Char = Chr(92)
+    Public Const Slash As Char = Chr(47)
+    Public Const BackSlash As Char = Chr(92)
     Public Const EqualSign As Char = Chr(61)
 End Class

@@ -9,5 +9,5 @@ Public Class ObjectInfo
     ''' <summary>
     ''' Get if supplier is order
     ''' </summary>
-    Public Const Tobeordered As Integer = 187
+    Public Const ToBeOrdered As Integer = 187
 End Class

@@ -6,7 +6,7 @@ Public Class StringTool
     ''' <summary>
     ''' Text form of -1, the value ObjectIdFromRank treats as no object.
     ''' </summary>
-    Public Const Unknow As String = "-1"
+    Public Const Unknown As String = "-1"
     Public Const Empty As String = ""
     Public Const Pipe As String = "|"
     Public Const Tab As String = vbTab
@@ -15,7 +15,7 @@ Public Class StringTool
     Public Const Comma As String = ","
     Public Const Dot As String = "."
     Public Const Colon As String = ":"
-    Public Const SemiColumn As String = ";"
+    Public Const Semicolon As String = ";"
     Public Const Percent As String = "%"
     Public Const Braces As String = "()"
     Public Const BraceOpen As String = "("
@@ -27,8 +27,8 @@ Public Class StringTool
     Public Const DoubleQuote As String = (Chr(34))
     Public Const WhiteSpace As String = " "
     Public Const Entities3dDelimiter As String = "@3D"
-    Public Const BackSlatch As String = "\"
-    Public Const Slatch As String = "/"
+    Public Const BackSlash As String = "\"
+    Public Const Slash As String = "/"
     Public Const sAnd As String = "AND"
     Public Const sOr As String = "OR"
     Public Const Succeed As String = "SUCCEED"

@@ -84,7 +84,7 @@ Public Class SupplierAnalysis
     End Function
 
     Public Function ArticleIsOrder(objectId As Long) As Boolean
-        Dim res As Object = CurrentScene.ObjectGetInfo(CurrentSessionId, objectId, ObjectInfo.Tobeordered)
+        Dim res As Object = CurrentScene.ObjectGetInfo(CurrentSessionId, objectId, ObjectInfo.ToBeOrdered)
         ' Late-bound comparison: only a value equal to 1 counts as to be ordered; Nothing or any
         ' other value gives False.
         If res = "1" Then
