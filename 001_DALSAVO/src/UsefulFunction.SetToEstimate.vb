@@ -13,22 +13,15 @@ Partial Module UsefulFunction
     Public Sub CalculateSetToEstimate(ByVal iSessionId As Integer, ByVal oAppli As Object, ByVal oScene As Object)
 
         Dim iNbOHead As Integer 'Nb de heading
-        Dim iNbOKitch As Integer
         Dim iIdOHead As Integer 'Id of heading
-        Dim iIdOKitch As Integer
         Dim iFloor As Integer = 0
         Dim sRefOHead As String = "" 'Ref of heading
-        Dim sRefOKitch As String = "" 'Ref of kitchen
         Dim sHeading As String = ""
         Dim sTypeObj As String = ""
         Dim dCountTotalPoint As Double 'total nb of point for the scene
         Dim loopa As Integer
-        Dim loopb As Integer
-        Dim loopc As Integer
         Dim dCountKeyInfo As Double = 0
         Dim dCountLostPoint As Double = 0
-        Dim lOldPriceK As Double = 0
-        Dim sTotalAmountEstimate As String
         Dim dFirst As Double
         Dim dSecond As Double
         Dim dThird As Double
@@ -36,56 +29,22 @@ Partial Module UsefulFunction
         Dim dLRemainder As Decimal
         Dim dCountTotalPointRemainder As Double = 0
         Dim sNewPriceK As String = ""
-        Dim List_Of_Obj As New List(Of String)
         Dim lRemainderTotal As Double = 0
-        Dim lRemainderNow As Double
-
-        Dim IsHeading As Boolean = False
-        Dim bCalculateAtEstimateValue As Boolean = False
-
-        'Used to get Keyword Information
-        Dim aKeywordValue() As String
-        Dim error_message As String
-        Dim sKitchenName As String
-        Dim sKitchenVendPrice As String
-
-        Dim sHeadingAppliancePrice As String
-        Dim sHeadingKitchenPrice As String
-        Dim sHeadingAccessoriePrice As String
 
         Dim arOrderPrice As New List(Of String)
         Dim arOrderPart() As String
-        Dim currentOrder As String
-        Dim iNbOfOrder As Integer
         Dim iCountIdObj As Integer
-        Dim iFlagIdObj As Integer
-        Dim iIdKitchen As Integer
         Dim iReturnCode As Integer
 
-        Dim dElecPrice As Double
         Dim dSumOfAllOtherItem As Double
-        Dim dOriginalTotalWorktopPrice As Double
-        Dim dOriginalWorktopPrice As Double
         Dim dRemainderWorktopPrice As Double
         Dim dSumOfRemainderWorktopPrice As Double
-        Dim dOriginalCompanyMargin As Double
 
-        Dim sPriceToSet As String
         Dim sCoefStep1 As String
         Dim sInvoicePrice As String
         Dim sPriceA As String
         Dim dInvoicePrice As Double
         Dim dProposalPrice As Double
-
-        Dim dHTPriceCalculatedApp As Double
-        Dim dHTPriceCalculatedAcc As Double
-        Dim dHTPriceCalculatedKit As Double
-        Dim dHTPriceOriginalApp As Double
-        Dim dHTPriceOriginalAcc As Double
-        Dim dHTPriceOriginalKit As Double
-        Dim dHTPartPriceKit As Double
-        Dim dHTPartPriceApp As Double
-        Dim dHTPartPriceAcc As Double
 
         Dim dTestTotalAmountEstimate As Double
         Dim dAmountLostPoint As Double
@@ -310,8 +269,7 @@ Partial Module UsefulFunction
 
             ' Items whose current price is zero or less are never counted as edited.
             If Math.Round(dInvoicePrice - dLRemainder, 0) <> Math.Round(dInvoicePrice - dProposalPrice, 0) And dLRemainder > 0 Then
-                lRemainderNow = Math.Abs(dInvoicePrice - dLRemainder - (dInvoicePrice - dProposalPrice))
-                lRemainderTotal += lRemainderNow
+                lRemainderTotal += Math.Abs(dInvoicePrice - dLRemainder - (dInvoicePrice - dProposalPrice))
                 ' Edited items leave the selection, so the redistribution below does not touch
                 ' them.
                 GListOfIdObj.Remove(CStr(iIdOHead))
@@ -330,11 +288,10 @@ Partial Module UsefulFunction
                 Dim sHeadingObj = oScene.ObjectGetInfo(iSessionId, iIdOHeadObj, OBJINFO_HEADINGRANK)
                 Dim sTypeObjObj = oScene.ObjectGetInfo(iSessionId, iIdOHeadObj, OBJINFO_TYPE)
                 sInvoicePrice = oScene.ObjectGetInfo(iSessionId, iIdOHeadObj, OBJINFO_PRICE)
-                Dim dPriceKObj = sInvoicePrice
 
 
                 'The price is rounded
-                Dim dOldPriceKObj = Math.Round(CDec(dPriceKObj), 2)
+                Dim dOldPriceKObj = Math.Round(CDec(sInvoicePrice), 2)
 
 
                 'check the validity of the article
