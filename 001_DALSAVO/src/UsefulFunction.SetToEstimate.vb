@@ -106,7 +106,7 @@ Partial Module UsefulFunction
 
 
                 'Get the reference of the heading
-                sRefOHead = oScene.ObjectGetInfo(iSessionId, iIdOHead, 8)
+                sRefOHead = oScene.ObjectGetInfo(iSessionId, iIdOHead, OBJINFO_REF)
 
                 'Get the heading name
                 sHeading = oScene.ObjectGetInfo(iSessionId, iIdOHead, OBJINFO_HEADINGRANK)
@@ -116,7 +116,6 @@ Partial Module UsefulFunction
 
                 If GListOfIdObj.Contains(CStr(iIdOHead)) = True Then
 
-                    'PART1
                     If sTypeObj = "0" Or sTypeObj = "4" Or sTypeObj = "5" Or sTypeObj = "6" Then
 
                         'Object I1 --> heading to set price
@@ -126,7 +125,7 @@ Partial Module UsefulFunction
                         ' leaves sPrice empty, and the item keeps its price.
                         Select Case sHeading
 
-                            Case "0", "1", "2", "3" 'kitchen
+                            Case HEADINGRANK_KITCHEN_0, HEADINGRANK_KITCHEN_1, HEADINGRANK_KITCHEN_2, HEADINGRANK_KITCHEN_3 'kitchen
 
                                 '1st step
                                 dFirst = GdCountKitchenPoint / dCountTotalPoint * (dTotalAmountEstimate / CDbl(GsPointValueKitSave.Replace(".", GsDecimalSeparator)))
@@ -165,7 +164,7 @@ Partial Module UsefulFunction
                                   "sR: " & sPrice & " : " & dCountLostPoint)
                                 End If
 
-                            Case "6" 'accessory
+                            Case HEADINGRANK_ACCESSORIE 'accessory
 
                                 '2nd step
                                 dSecond = (GdCountAccessoriePoint / dCountTotalPoint * (dTotalAmountEstimate / CDbl(GsPointValueAccSave.Replace(".", GsDecimalSeparator))))
@@ -191,7 +190,7 @@ Partial Module UsefulFunction
                                   "sR: " & sPrice)
                                 End If
 
-                            Case "4"
+                            Case HEADINGRANK_APPLIANCE
 
                                 '3rd step
                                 dThird = (GdCountAppliancePoint / dCountTotalPoint * (dTotalAmountEstimate / CDbl(GsPointValueAppSave.Replace(".", GsDecimalSeparator))))
@@ -337,7 +336,6 @@ Partial Module UsefulFunction
                 ' sHeading holds the price here, not the rank.
                 sHeading = oScene.ObjectGetInfo(iSessionId, iIdOHead, OBJINFO_PRICE)
 
-                'PART2
                 'We check if the items has price and if the item is modified or selected
                 sInvoicePrice = GoScene.ObjectGetKeywordInfo(GiSessionId, iIdOHead, "@Objet.EcoMobHT(2)")
                 sPriceA = GoScene.ObjectGetKeywordInfo(GiSessionId, iIdOHead, "@Objet.EcoPartHT(2)")
@@ -352,11 +350,11 @@ Partial Module UsefulFunction
                     sPriceA = "0"
                 End If
                 Select Case sTypeObjObj
-                    Case "0", "1", "2", "3"
+                    Case HEADINGRANK_KITCHEN_0, HEADINGRANK_KITCHEN_1, HEADINGRANK_KITCHEN_2, HEADINGRANK_KITCHEN_3
                         sHeading = sHeading.Replace(".", GsDecimalSeparator) * GsPointValueKitSave.Replace(".", GsDecimalSeparator) * GsCoefVKitchen.Replace(".", GsDecimalSeparator)
-                    Case "6"
+                    Case HEADINGRANK_ACCESSORIE
                         sHeading = sHeading.Replace(".", GsDecimalSeparator) * GsPointValueAccSave.Replace(".", GsDecimalSeparator) * GsCoefVAccessorie.Replace(".", GsDecimalSeparator)
-                    Case "4"
+                    Case HEADINGRANK_APPLIANCE
                         sHeading = sHeading.Replace(".", GsDecimalSeparator) * GsPointValueAppSave.Replace(".", GsDecimalSeparator) * GsCoefVAppliance.Replace(".", GsDecimalSeparator)
                 End Select
 
