@@ -34,7 +34,7 @@ Partial Module UsefulFunction
         Dim arOrderPrice As New List(Of String)
         Dim arOrderPart() As String
         Dim iCountIdObj As Integer
-        Dim iReturnCode As Integer
+        Dim iOrderIndex As Integer
 
         Dim dSumOfAllOtherItem As Double
         Dim dRemainderWorktopPrice As Double
@@ -84,8 +84,7 @@ Partial Module UsefulFunction
         ''''''''''''''''''''''''''
         ' BEGIN DISABLE EVENTS
         ''''''''''''''''''''''''''
-        Dim bDisableEvents As Integer = GoScene.SceneSetEventMask(iSessionId, _
-                                                                  SceneEnum.ObjectEventMask.None)
+        Dim iPreviousEventMask As Integer = GoScene.SceneSetEventMask(iSessionId, SceneEnum.ObjectEventMask.None)
         ' Events are set back to All in the Finally at the end, even when a later pass throws.
         Try
 
@@ -321,14 +320,14 @@ Partial Module UsefulFunction
 
             Next
 
-            iReturnCode = 0
+            iOrderIndex = 0
             ' Turns each recorded item's current price back into an amount with its group's point
             ' value and coefficient. Empty values count as 0. A rank outside the three groups adds
             ' its raw price.
             For iCountIdObj = 0 To arOrderPrice.Count - 1
                 arOrderPart = Split(arOrderPrice(iCountIdObj), ";")
                 iIdOHead = arOrderPart(0)
-                Dim sTypeObjObj = oScene.ObjectGetInfo(iSessionId, iIdOHead, OBJINFO_HEADINGRANK)
+                Dim sHeadingObj = oScene.ObjectGetInfo(iSessionId, iIdOHead, OBJINFO_HEADINGRANK)
                 sHeading = "0"
                 sInvoicePrice = "0"
                 sPriceA = "0"
@@ -349,7 +348,7 @@ Partial Module UsefulFunction
                 If sPriceA = "" Then
                     sPriceA = "0"
                 End If
-                Select Case sTypeObjObj
+                Select Case sHeadingObj
                     Case HEADINGRANK_KITCHEN_0, HEADINGRANK_KITCHEN_1, HEADINGRANK_KITCHEN_2, HEADINGRANK_KITCHEN_3
                         sHeading = sHeading.Replace(".", GsDecimalSeparator) * GsPointValueKitSave.Replace(".", GsDecimalSeparator) * GsCoefVKitchen.Replace(".", GsDecimalSeparator)
                     Case HEADINGRANK_ACCESSORIE
@@ -369,11 +368,11 @@ Partial Module UsefulFunction
             ' excess. If there is none, events are restored and the method returns without a final
             ' adjustment.
             Do
-                If iReturnCode > arOrderPrice.Count - 1 Then
-                    bDisableEvents = GoScene.SceneSetEventMask(iSessionId, SceneEnum.ObjectEventMask.All)
+                If iOrderIndex > arOrderPrice.Count - 1 Then
+                    iPreviousEventMask = GoScene.SceneSetEventMask(iSessionId, SceneEnum.ObjectEventMask.All)
                     Exit Sub
                 End If
-                arOrderPart = Split(arOrderPrice(iReturnCode), ";")
+                arOrderPart = Split(arOrderPrice(iOrderIndex), ";")
                 iSelObj = CInt(arOrderPart(0))
 
                 sNewPriceK = oScene.ObjectGetInfo(iSessionId, iSelObj, OBJINFO_PRICE)
@@ -383,7 +382,7 @@ Partial Module UsefulFunction
                 dLostPointKit = dAmountLostPoint / CDbl(GsCoefVKitchen.Replace(".", GsDecimalSeparator)) / CDbl(GsPointValueKitSave.Replace(".", GsDecimalSeparator))
 
                 If sNewPriceK = "" OrElse CDbl(sNewPriceK.Replace(".", GsDecimalSeparator)) < dAmountLostPoint Then
-                    iReturnCode += 1
+                    iOrderIndex += 1
                 Else
                     Exit Do
                 End If
@@ -399,8 +398,7 @@ Partial Module UsefulFunction
         ''''''''''''''''''''''''''
 
         Finally
-            bDisableEvents = GoScene.SceneSetEventMask(iSessionId, _
-                                                               SceneEnum.ObjectEventMask.All)
+            iPreviousEventMask = GoScene.SceneSetEventMask(iSessionId, SceneEnum.ObjectEventMask.All)
         End Try
 
     End Sub
