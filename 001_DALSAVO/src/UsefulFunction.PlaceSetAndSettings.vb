@@ -13,7 +13,6 @@ Partial Module UsefulFunction
         Dim inputLine As String
         Dim sSetRefNoActive As String = ""
         Dim sSetPriceNoActive As String = ""
-        Dim sSetPurchasePrice As String
         Dim bLoop As Boolean = False
         Dim dDiffK, dDiffA, dDiffAcc As Double
 
@@ -77,10 +76,8 @@ Partial Module UsefulFunction
     Public Sub NChangeSetRefAndValue(sInputFile() As String)
         Dim inputLine As String
 
-        Dim sKeySetInfoCSV() As String
         Dim sSetRefNoActive As String = ""
         Dim sSetPriceNoActive As String = ""
-        Dim sSetPurchasePrice As String
         Dim bLoop As Boolean = False
         Dim dDiffK, dDiffA, dDiffAcc As Double
 
@@ -193,8 +190,6 @@ Partial Module UsefulFunction
                 iPriceMode = 1
 
         End Select
-        Dim dQte As Double = 1
-        Dim iCounter = 0
         ' This turns a net discount percent into a multiplier, e.g. 15 gives 0.85.
         Dim sRemisenet As String = Convert.ToString(1 - Convert.ToDouble(GfSGForm.RemNet_TBX.Text) * 0.01)
 
@@ -336,16 +331,14 @@ Partial Module UsefulFunction
     End Sub
     Public Function ReadSettingInSpace(sRemKey As String) As String
         ' A missing key returns Nothing. Callers replace null or empty with a default.
-        Dim sRemTarif As String = INIRead(SpaceIni.PathName.Dir, "BlockSets", SupplierKeyInSpace(GsFileNameSetCsv) & sRemKey, Nothing)
-        Return sRemTarif
+        Return INIRead(SpaceIni.PathName.Dir, "BlockSets", SupplierKeyInSpace(GsFileNameSetCsv) & sRemKey, Nothing)
     End Function
     ''' <summary>
     ''' This recomputes the gross, net and sale totals from the settings text boxes.
     ''' </summary>
     Public Sub CalculateSetting()
-        Dim dBrut, dRemBrut, dNet, dRemNet, dTV, dRBrutPrice, dNetPrice, dRemNetPrice, dTVSET As Double
+        Dim dBrut, dRemBrut, dNet, dRemNet As Double
         Dim decTVSET As Decimal
-        Dim sLine As String
 
         dBrut = Convert.ToDouble(GfSGForm.Brut_TBX.Text)
         dRemBrut = Convert.ToDouble(GfSGForm.RemBrut_TBX.Text)
