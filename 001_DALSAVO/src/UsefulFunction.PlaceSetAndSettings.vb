@@ -39,13 +39,13 @@ Partial Module UsefulFunction
         ' match, the last one wins. When none match, the saved differences keep their previous
         ' values.
         For Each inputLine In sInputFile
-            If sSetRefNoActive = GetStringFromListPosition(inputLine, 0) And
-                GsGP = GetStringFromListPosition(inputLine, 1) Then
+            If sSetRefNoActive = GetStringFromListPosition(inputLine, CSV_COL_REF_SET) And
+                GsGP = GetStringFromListPosition(inputLine, CSV_COL_GROUP_MODEL_SET) Then
 
                 bLoop = True
-                Dim sKitchenHeading As String = GetStringFromListPosition(inputLine, 4)
-                Dim sApplianceHeading As String = GetStringFromListPosition(inputLine, 5)
-                Dim sAccessorieHeading As String = GetStringFromListPosition(inputLine, 6)
+                Dim sKitchenHeading As String = GetStringFromListPosition(inputLine, CSV_COL_KITCHEN_POINT_SET)
+                Dim sApplianceHeading As String = GetStringFromListPosition(inputLine, CSV_COL_APPLIANCE_POINT_SET)
+                Dim sAccessorieHeading As String = GetStringFromListPosition(inputLine, CSV_COL_ACCESSORIE_POINT_SET)
 
                 ' Point difference equals the CSV points minus the current points, e.g. 1200 - 950
                 ' = 250. Non-numeric text throws a FormatException, read with the current culture.
@@ -81,7 +81,7 @@ Partial Module UsefulFunction
         Dim bLoop As Boolean = False
         Dim dDiffK, dDiffA, dDiffAcc As Double
 
-        sSetRefNoActive = GfForm.NSETLIST_DGV.Item(0, GiRowChg).Value
+        sSetRefNoActive = GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, GiRowChg).Value
 
         sSetPriceNoActive = GsSetListPrice(GiRowChgSel)
 
@@ -114,18 +114,18 @@ Partial Module UsefulFunction
         ' column 0 key before the first "_" is compared, and range and company must match too.
         For Each inputLine In sInputFile
             Dim sSplitKeyCSV() As String
-            sSplitKeyCSV = Split(GetStringFromListPosition(inputLine, 0), "_")
-            Dim sGamme As String = GetStringFromListPosition(inputLine, 1)
-            Dim sCmpag As String = GetStringFromListPosition(inputLine, 2)
+            sSplitKeyCSV = Split(GetStringFromListPosition(inputLine, CSV_COL_REF_SET), "_")
+            Dim sGamme As String = GetStringFromListPosition(inputLine, CSV_COL_GROUP_MODEL_SET)
+            Dim sCmpag As String = GetStringFromListPosition(inputLine, CSV_COL_MODEL_SET)
 
             If GsSetRef = sSplitKeyCSV(0) And
                     GsGP = sGamme And
                     GsCMP = sCmpag Then
 
                 bLoop = True
-                Dim sKitchenHeading As String = GetStringFromListPosition(inputLine, 4)
-                Dim sApplianceHeading As String = GetStringFromListPosition(inputLine, 5)
-                Dim sAccessorieHeading As String = GetStringFromListPosition(inputLine, 6)
+                Dim sKitchenHeading As String = GetStringFromListPosition(inputLine, CSV_COL_KITCHEN_POINT_SET)
+                Dim sApplianceHeading As String = GetStringFromListPosition(inputLine, CSV_COL_APPLIANCE_POINT_SET)
+                Dim sAccessorieHeading As String = GetStringFromListPosition(inputLine, CSV_COL_ACCESSORIE_POINT_SET)
 
                 dDiffK = Convert.ToDouble(sKitchenHeading) - GdKitchenPointSet
                 dDiffA = Convert.ToDouble(sApplianceHeading) - GdAppliancePointSet
@@ -216,7 +216,7 @@ Partial Module UsefulFunction
 
             ' CStr formats the discount with the current culture before it is written to heading
             ' 0.
-            GbOk = GoScene.HeadingSetInfo(GiSessionId, 0, CStr(dSetDiscount), 1)
+            GbOk = GoScene.HeadingSetInfo(GiSessionId, 0, CStr(dSetDiscount), HDRINFO_DISCOUNTVALUE)
 
             Dim dSetDiscountN As Double = CDbl(GfForm.NSETDISCOUNT_TBX.Text)
             If GbPurchasePrice Then
@@ -225,7 +225,7 @@ Partial Module UsefulFunction
                 dSetDiscountN = Math.Round(CDbl(GfForm.NSETDISCOUNT_TBX.Text), 2)
             End If
 
-            GbOk = GoScene.HeadingSetInfo(GiSessionId, 0, CStr(dSetDiscountN), 1)
+            GbOk = GoScene.HeadingSetInfo(GiSessionId, 0, CStr(dSetDiscountN), HDRINFO_DISCOUNTVALUE)
 
             '******************* Debbug option
         Catch ex As Exception
@@ -390,10 +390,10 @@ Partial Module UsefulFunction
         Dim iGetObjectsNb, iCount, iGetObjectId As Integer
 
         'get the number of objects in block
-        iGetObjectsNb = GoScene.HeadingGetObjectsNb(GiSessionId, 0, 0)
+        iGetObjectsNb = GoScene.HeadingGetObjectsNb(GiSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED)
         ' Object indices start at 1. With no objects the loop does not run.
         For iCount = 1 To iGetObjectsNb
-            iGetObjectId = GoScene.HeadingGetObjectId(GiSessionId, 0, 0, iCount)
+            iGetObjectId = GoScene.HeadingGetObjectId(GiSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED, iCount)
             ' An empty string clears the KeySetCode custom info on each object.
             GbOk = GoScene.ObjectSetCustomInfo(GiSessionId, iGetObjectId, String.Empty, "KeySetCode")
         Next
