@@ -43,15 +43,15 @@ Partial Module UsefulFunction
                 GsGP = GetStringFromListPosition(inputLine, CSV_COL_GROUP_MODEL_SET) Then
 
                 bLoop = True
-                Dim sKitchenHeading As String = GetStringFromListPosition(inputLine, CSV_COL_KITCHEN_POINT_SET)
-                Dim sApplianceHeading As String = GetStringFromListPosition(inputLine, CSV_COL_APPLIANCE_POINT_SET)
-                Dim sAccessorieHeading As String = GetStringFromListPosition(inputLine, CSV_COL_ACCESSORIE_POINT_SET)
+                Dim sKitchenPoints As String = GetStringFromListPosition(inputLine, CSV_COL_KITCHEN_POINT_SET)
+                Dim sAppliancePoints As String = GetStringFromListPosition(inputLine, CSV_COL_APPLIANCE_POINT_SET)
+                Dim sAccessoriePoints As String = GetStringFromListPosition(inputLine, CSV_COL_ACCESSORIE_POINT_SET)
 
                 ' Point difference equals the CSV points minus the current points, e.g. 1200 - 950
                 ' = 250. Non-numeric text throws a FormatException, read with the current culture.
-                dDiffK = Convert.ToDouble(sKitchenHeading) - GdKitchenPointSet
-                dDiffA = Convert.ToDouble(sApplianceHeading) - GdAppliancePointSet
-                dDiffAcc = Convert.ToDouble(sAccessorieHeading) - GdAccessoriePointSet
+                dDiffK = Convert.ToDouble(sKitchenPoints) - GdKitchenPointSet
+                dDiffA = Convert.ToDouble(sAppliancePoints) - GdAppliancePointSet
+                dDiffAcc = Convert.ToDouble(sAccessoriePoints) - GdAccessoriePointSet
 
                 GdDiffKitSave = dDiffK
                 GdDiffAppSave = dDiffA
@@ -71,7 +71,7 @@ Partial Module UsefulFunction
     End Sub
     ''' <summary>
     ''' Same as ChangeSetRefAndValue for the N grid, but the reference is trimmed first and the
-    ''' company must also match.
+    ''' model code must also match.
     ''' </summary>
     Public Sub NChangeSetRefAndValue(sInputFile() As String)
         Dim inputLine As String
@@ -111,25 +111,25 @@ Partial Module UsefulFunction
 
 
         ' Matching rows must be contiguous, as in ChangeSetRefAndValue. Only the part of the
-        ' column 0 key before the first "_" is compared, and range and company must match too.
+        ' column 0 key before the first "_" is compared, and range and model code must match too.
         For Each inputLine In sInputFile
             Dim sSplitKeyCSV() As String
             sSplitKeyCSV = Split(GetStringFromListPosition(inputLine, CSV_COL_REF_SET), "_")
             Dim sGamme As String = GetStringFromListPosition(inputLine, CSV_COL_GROUP_MODEL_SET)
-            Dim sCmpag As String = GetStringFromListPosition(inputLine, CSV_COL_MODEL_SET)
+            Dim sCMP As String = GetStringFromListPosition(inputLine, CSV_COL_MODEL_SET)
 
             If GsSetRef = sSplitKeyCSV(0) And
                     GsGP = sGamme And
-                    GsCMP = sCmpag Then
+                    GsCMP = sCMP Then
 
                 bLoop = True
-                Dim sKitchenHeading As String = GetStringFromListPosition(inputLine, CSV_COL_KITCHEN_POINT_SET)
-                Dim sApplianceHeading As String = GetStringFromListPosition(inputLine, CSV_COL_APPLIANCE_POINT_SET)
-                Dim sAccessorieHeading As String = GetStringFromListPosition(inputLine, CSV_COL_ACCESSORIE_POINT_SET)
+                Dim sKitchenPoints As String = GetStringFromListPosition(inputLine, CSV_COL_KITCHEN_POINT_SET)
+                Dim sAppliancePoints As String = GetStringFromListPosition(inputLine, CSV_COL_APPLIANCE_POINT_SET)
+                Dim sAccessoriePoints As String = GetStringFromListPosition(inputLine, CSV_COL_ACCESSORIE_POINT_SET)
 
-                dDiffK = Convert.ToDouble(sKitchenHeading) - GdKitchenPointSet
-                dDiffA = Convert.ToDouble(sApplianceHeading) - GdAppliancePointSet
-                dDiffAcc = Convert.ToDouble(sAccessorieHeading) - GdAccessoriePointSet
+                dDiffK = Convert.ToDouble(sKitchenPoints) - GdKitchenPointSet
+                dDiffA = Convert.ToDouble(sAppliancePoints) - GdAppliancePointSet
+                dDiffAcc = Convert.ToDouble(sAccessoriePoints) - GdAccessoriePointSet
 
                 GdDiffKitSave = dDiffK
                 GdDiffAppSave = dDiffA
@@ -156,7 +156,7 @@ Partial Module UsefulFunction
     ''' This writes the set discount into the estimate, either as purchase price or scaled by the
     ''' sales coefficient.
     ''' </summary>
-    Public Sub PlaceSetToEstimate(GiSessionId As Integer, sSetCode As String, sSetPriceDiscount As String, dSetDiff As Double,
+    Public Sub PlaceSetToEstimate(iSessionId As Integer, sSetCode As String, sSetPriceDiscount As String, dSetDiff As Double,
                                   sKitchenHeading As String, sApplianceHeading As String, sAccessorieHeading As String)
         Dim bCheckLoop As Boolean = True
         Dim iPriceMode As Integer
@@ -216,7 +216,7 @@ Partial Module UsefulFunction
 
             ' CStr formats the discount with the current culture before it is written to heading
             ' 0.
-            GbOk = GoScene.HeadingSetInfo(GiSessionId, 0, CStr(dSetDiscount), HDRINFO_DISCOUNTVALUE)
+            GbOk = GoScene.HeadingSetInfo(iSessionId, 0, CStr(dSetDiscount), HDRINFO_DISCOUNTVALUE)
 
             Dim dSetDiscountN As Double = CDbl(GfForm.NSETDISCOUNT_TBX.Text)
             If GbPurchasePrice Then
@@ -225,7 +225,7 @@ Partial Module UsefulFunction
                 dSetDiscountN = Math.Round(CDbl(GfForm.NSETDISCOUNT_TBX.Text), 2)
             End If
 
-            GbOk = GoScene.HeadingSetInfo(GiSessionId, 0, CStr(dSetDiscountN), HDRINFO_DISCOUNTVALUE)
+            GbOk = GoScene.HeadingSetInfo(iSessionId, 0, CStr(dSetDiscountN), HDRINFO_DISCOUNTVALUE)
 
             '******************* Debbug option
         Catch ex As Exception
