@@ -7,7 +7,7 @@ Imports System.IO
 
 Partial Module UsefulFunction
 
-    '02B Load list price in Set form
+    'Load list price in Set form
     Public Sub NLoadSetListInForm(ByVal sInputFile() As String, dCoefABrut As Double, dCoefANetAcc As Double, dCoefANetApp As Double, decCvente As Double)
 
         ' Fills NSETLIST_DGV with the lines of sInputFile whose price group and model match the
@@ -95,37 +95,37 @@ Partial Module UsefulFunction
 
         For Each sSetListElement As String In sInputFile
 
-            sSetGroupP = GetStringFromListPosition(sSetListElement, 1)
-            sSetCodeM = GetStringFromListPosition(sSetListElement, 2)
+            sSetGroupP = GetStringFromListPosition(sSetListElement, CSV_COL_GROUP_MODEL_SET)
+            sSetCodeM = GetStringFromListPosition(sSetListElement, CSV_COL_MODEL_SET)
             ' Group and model must both equal the project's and be non-empty. Other lines are
             ' skipped and do not advance iCnt.
             If sSetGroupP = GsGP And sSetCodeM = GsCMP And sSetGroupP <> "" And sSetCodeM <> "" Then
 
-                GsSetListPrice(iCnt) = GetStringFromListPosition(sSetListElement, 3)
+                GsSetListPrice(iCnt) = GetStringFromListPosition(sSetListElement, CSV_COL_PRICE_SET)
 
                 ' Line layout: 0 reference, 1 group, 2 model, 3 set price, 4 to 7 points for
                 ' kitchen, appliance, accessory and worktop, 8 to 10 amounts for kitchen,
                 ' appliance and accessory. The worktop amount sits at CSV_COL_WORKTOP_PRICE_SET.
-                GsSetListAmountPointKitchen(iCnt) = GetStringFromListPosition(sSetListElement, 4)
-                GsSetListAmountPointWorkTop(iCnt) = GetStringFromListPosition(sSetListElement, 7)
-                GsSetListAmountPointAppliance(iCnt) = GetStringFromListPosition(sSetListElement, 5)
-                GsSetListAmountPointAccessorie(iCnt) = GetStringFromListPosition(sSetListElement, 6)
+                GsSetListAmountPointKitchen(iCnt) = GetStringFromListPosition(sSetListElement, CSV_COL_KITCHEN_POINT_SET)
+                GsSetListAmountPointWorkTop(iCnt) = GetStringFromListPosition(sSetListElement, CSV_COL_WORKTOP_POINT_SET)
+                GsSetListAmountPointAppliance(iCnt) = GetStringFromListPosition(sSetListElement, CSV_COL_APPLIANCE_POINT_SET)
+                GsSetListAmountPointAccessorie(iCnt) = GetStringFromListPosition(sSetListElement, CSV_COL_ACCESSORIE_POINT_SET)
 
-                GsSetListAmountKitchen(iCnt) = GetStringFromListPosition(sSetListElement, 8)
+                GsSetListAmountKitchen(iCnt) = GetStringFromListPosition(sSetListElement, CSV_COL_KITCHEN_PRICE_SET)
                 GsSetListAmountWorkTop(iCnt) = GetStringFromListPosition(sSetListElement, CSV_COL_WORKTOP_PRICE_SET)
-                GsSetListAmountAppliance(iCnt) = GetStringFromListPosition(sSetListElement, 9)
-                GsSetListAmountAccessorie(iCnt) = GetStringFromListPosition(sSetListElement, 10)
+                GsSetListAmountAppliance(iCnt) = GetStringFromListPosition(sSetListElement, CSV_COL_APPLIANCE_PRICE_SET)
+                GsSetListAmountAccessorie(iCnt) = GetStringFromListPosition(sSetListElement, CSV_COL_ACCESSORIE_PRICE_SET)
 
                 GfForm.NSETLIST_DGV.Rows.Add(1)
 
-                sSetRef = GetStringFromListPosition(sSetListElement, 0)
+                sSetRef = GetStringFromListPosition(sSetListElement, CSV_COL_REF_SET)
 
                 ' Only the part before the first underscore is shown. A reference without one is
                 ' shown whole.
                 Dim sSetListPartialInfo() As String = Split(sSetRef, "_")
 
                 ' -- Get Info From CSV File -- '
-                GfForm.NSETLIST_DGV.Item(0, iCnt).Value = sSetListPartialInfo(0)
+                GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, iCnt).Value = sSetListPartialInfo(0)
 
                 ' -- Compute Remise (For Appliance or Accoesorie) -- '
                 dMaxSetDiscountForKit = decCvente * Convert.ToDouble(GfSGForm.RemNet_TBX.Text)
@@ -156,14 +156,14 @@ Partial Module UsefulFunction
 
                         dKitchenDiscountRed = 0
                         dKitchenDiscount = Math.Abs(dSetRemForKitWithWT)
-                        GfForm.NSETLIST_DGV.Item(3, iCnt).Value = dKitchenDiscount
+                        GfForm.NSETLIST_DGV.Item(DGV_COL_DM_SET, iCnt).Value = dKitchenDiscount
                     Else
 
                         dKitchenDiscountRed = dSetRemForKitWithWT
                         dKitchenDiscount = 0
 
-                        GfForm.NSETLIST_DGV.Item(3, iCnt).Value = dKitchenDiscountRed
-                        GfForm.NSETLIST_DGV.Item(3, iCnt).Style.ForeColor = Color.Red
+                        GfForm.NSETLIST_DGV.Item(DGV_COL_DM_SET, iCnt).Value = dKitchenDiscountRed
+                        GfForm.NSETLIST_DGV.Item(DGV_COL_DM_SET, iCnt).Style.ForeColor = Color.Red
 
                     End If
 
@@ -200,10 +200,10 @@ Partial Module UsefulFunction
                     Dim dSetRemForWorkTopWithKit As Double = dKitchenDiscountRed + dWorkTopRemWithKit
 
                     If dSetRemForWorkTopWithKit < 0 Then
-                        GfForm.NSETLIST_DGV.Item(3, iCnt).Value = Math.Abs(dSetRemForWorkTopWithKit)
+                        GfForm.NSETLIST_DGV.Item(DGV_COL_DM_SET, iCnt).Value = Math.Abs(dSetRemForWorkTopWithKit)
                     Else
-                        GfForm.NSETLIST_DGV.Item(3, iCnt).Value = dSetRemForWorkTopWithKit
-                        GfForm.NSETLIST_DGV.Item(3, iCnt).Style.ForeColor = Color.Red
+                        GfForm.NSETLIST_DGV.Item(DGV_COL_DM_SET, iCnt).Value = dSetRemForWorkTopWithKit
+                        GfForm.NSETLIST_DGV.Item(DGV_COL_DM_SET, iCnt).Style.ForeColor = Color.Red
                     End If
 
                 End If
@@ -216,12 +216,12 @@ Partial Module UsefulFunction
                 If dApplianceDiscount < 0 Then
                     dApplianceDiscountRed = 0
                     dApplianceDiscount = Math.Abs(dApplianceDiscount)
-                    GfForm.NSETLIST_DGV.Item(4, iCnt).Value = dApplianceDiscount
+                    GfForm.NSETLIST_DGV.Item(DGV_COL_DE_SET, iCnt).Value = dApplianceDiscount
                 Else
                     dApplianceDiscountRed = dApplianceDiscount
                     dApplianceDiscount = 0
-                    GfForm.NSETLIST_DGV.Item(4, iCnt).Value = dApplianceDiscountRed
-                    GfForm.NSETLIST_DGV.Item(4, iCnt).Style.ForeColor = Color.Red
+                    GfForm.NSETLIST_DGV.Item(DGV_COL_DE_SET, iCnt).Value = dApplianceDiscountRed
+                    GfForm.NSETLIST_DGV.Item(DGV_COL_DE_SET, iCnt).Style.ForeColor = Color.Red
                 End If
 
                 ' The accessory difference goes into no column. It only feeds dUnUsedSetDiscount.
@@ -290,11 +290,11 @@ Partial Module UsefulFunction
 
                 ' Column 1 is the estimate before decCvente and column 2 after it. A decCvente of
                 ' zero gives Infinity or NaN here rather than an exception.
-                GfForm.NSETLIST_DGV(1, iCnt).Value = Math.Round(dTotAmountEstimate / decCvente, 2)
-                GfForm.NSETLIST_DGV(2, iCnt).Value = Math.Round(dTotAmountEstimate, 2)
+                GfForm.NSETLIST_DGV(DGV_COL_PA_SET, iCnt).Value = Math.Round(dTotAmountEstimate / decCvente, 2)
+                GfForm.NSETLIST_DGV(DGV_COL_PV_SET, iCnt).Value = Math.Round(dTotAmountEstimate, 2)
                 ' Column 6 keeps iCnt, the index into the Gs arrays, so each row still finds its
                 ' data after the sort.
-                GfForm.NSETLIST_DGV(6, iCnt).Value = iCnt
+                GfForm.NSETLIST_DGV(DGV_COL_ID_SET, iCnt).Value = iCnt
                 ' ---- '
 
                 iCnt = iCnt + 1
@@ -321,8 +321,8 @@ Partial Module UsefulFunction
                 ' shown and sLastProcessedSetRef stays empty.
                 ' The rows are compared on the column's values: Mono's column sort parses the
                 ' currency-formatted text and throws.
-                GfForm.NSETLIST_DGV.Sort(Comparer(Of DataGridViewRow).Create(Function(a, b) CDbl(a.Cells(2).Value).CompareTo(CDbl(b.Cells(2).Value))))
-                sLastProcessedSetRef = GfForm.NSETLIST_DGV(0, 0).Value
+                GfForm.NSETLIST_DGV.Sort(Comparer(Of DataGridViewRow).Create(Function(a, b) CDbl(a.Cells(DGV_COL_PV_SET).Value).CompareTo(CDbl(b.Cells(DGV_COL_PV_SET).Value))))
+                sLastProcessedSetRef = GfForm.NSETLIST_DGV(DGV_COL_REF_SET, 0).Value
             End If
 
         Catch ex As Exception
@@ -404,26 +404,26 @@ Partial Module UsefulFunction
         ' The no-set row is inserted after the sort so it always stays at row 0, also when no set
         ' matched.
         If GLanguage = "FRA" Then
-            GfForm.NSETLIST_DGV.Item(0, 0).Value = "Aucun"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, 0).Value = "Aucun"
         ElseIf GLanguage = "ESP" Then
-            GfForm.NSETLIST_DGV.Item(0, 0).Value = "No"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, 0).Value = "No"
         ElseIf GLanguage = "ENG" Then
-            GfForm.NSETLIST_DGV.Item(0, 0).Value = "None"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, 0).Value = "None"
         ElseIf GLanguage = "DEU" Then
-            GfForm.NSETLIST_DGV.Item(0, 0).Value = "Keiner"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, 0).Value = "Keiner"
         ElseIf GLanguage = "HUN" Then
-            GfForm.NSETLIST_DGV.Item(0, 0).Value = "Semmi"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, 0).Value = "Semmi"
         ElseIf GLanguage = "ROM" Then
-            GfForm.NSETLIST_DGV.Item(0, 0).Value = "Niciunul"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, 0).Value = "Niciunul"
         Else
-            GfForm.NSETLIST_DGV.Item(0, 0).Value = "None"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, 0).Value = "None"
         End If
 
-        GfForm.NSETLIST_DGV.Item(1, 0).Value = "0"
-        GfForm.NSETLIST_DGV.Item(2, 0).Value = "0"
-        GfForm.NSETLIST_DGV.Item(3, 0).Value = "0"
-        GfForm.NSETLIST_DGV.Item(4, 0).Value = "0"
-        GfForm.NSETLIST_DGV.Item(6, 0).Value = "0"
+        GfForm.NSETLIST_DGV.Item(DGV_COL_PA_SET, 0).Value = "0"
+        GfForm.NSETLIST_DGV.Item(DGV_COL_PV_SET, 0).Value = "0"
+        GfForm.NSETLIST_DGV.Item(DGV_COL_DM_SET, 0).Value = "0"
+        GfForm.NSETLIST_DGV.Item(DGV_COL_DE_SET, 0).Value = "0"
+        GfForm.NSETLIST_DGV.Item(DGV_COL_ID_SET, 0).Value = "0"
 
         ' -- Flag The Best Set (Cheapest Or Nearest) -- '
 
