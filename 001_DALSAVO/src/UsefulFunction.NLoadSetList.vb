@@ -35,8 +35,8 @@ Partial Module UsefulFunction
         Dim dKitchenDiscountRed As Double
         Dim dWorkTopDiscountRed As Double
 
-        Dim dMaxSetDiscountForKit As Double
-        Dim dMaxSetDiscountForWTop As Double
+        Dim dSaleRemNet As Double
+        Dim dNetSaleCoef As Double
 
         Dim dP_VALUE_KIT As Double
         Dim dP_VALUE_ACC As Double
@@ -128,12 +128,12 @@ Partial Module UsefulFunction
                 GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, iCnt).Value = sSetListPartialInfo(0)
 
                 ' -- Compute Remise (For Appliance or Accoesorie) -- '
-                dMaxSetDiscountForKit = decCvente * Convert.ToDouble(GfSGForm.RemNet_TBX.Text)
+                dSaleRemNet = decCvente * Convert.ToDouble(GfSGForm.RemNet_TBX.Text)
                 ' Multiplication binds first, so this is decCvente * (1 - RemNet / 100). With
                 ' decCvente 1.2 and RemNet 10 it gives 1.2 - 0.12 = 1.08, and a set price of 1000
                 ' becomes dSetPri 1080.
-                dMaxSetDiscountForWTop = decCvente - dMaxSetDiscountForKit * 0.01  ' -- Max Discount In Euros (Foreach ArraySet)
-                dSetPri = Math.Round(Convert.ToDouble(GsSetListPrice(iCnt)) * dMaxSetDiscountForWTop, 2)
+                dNetSaleCoef = decCvente - dSaleRemNet * 0.01
+                dSetPri = Math.Round(Convert.ToDouble(GsSetListPrice(iCnt)) * dNetSaleCoef, 2)
 
 
                 ' -- ATTENTION : FAIRE LA DIFFERENCE ENTRE KIT = 0 ET < 0 : Si Kit = 0 Alors Tester Accesorie et appliance sinon NE PAS LE FAIRE -- '
