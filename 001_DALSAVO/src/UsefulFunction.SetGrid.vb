@@ -28,7 +28,7 @@ Partial Module UsefulFunction
                     ' line's supplier id alone decides whether the worktop checkbox is shown and
                     ' checked.
                     For Each sCSVTextFileLine In GsCSVtextFile
-                        GsSupplierId = GetStringFromListPosition(sCSVTextFileLine, 12)
+                        GsSupplierId = GetStringFromListPosition(sCSVTextFileLine, CSV_COL_SUPPLIER_ID)
                         Select Case GsSupplierId
                             Case "89", "164"
                                 GfForm.WTSet_CHB.Enabled = True
@@ -60,11 +60,11 @@ Partial Module UsefulFunction
                 '---* This code forces the recording of the change:
                 ReadDisplayCalculateSetting()
                 GsSupplierName = NFindSupplierNameInCSVFile()
-                If GfForm.NSETLIST_DGV.Item(5, i).Value = True Then
+                If GfForm.NSETLIST_DGV.Item(DGV_COL_SEL_SET, i).Value = True Then
                     ' GiRowChg is the row index CalculateWithoutWorkTop later reads, so it must be
                     ' set before that call.
                     GiRowChg = i
-                    GiRowChgSel = CInt(GfForm.NSETLIST_DGV.Item(6, GiRowChg).Value)
+                    GiRowChgSel = CInt(GfForm.NSETLIST_DGV.Item(DGV_COL_ID_SET, GiRowChg).Value)
                     '* changes the setting in the setList_DGV and updates the Kitchen Refs
                     NChangeSetRefAndValue(GsCSVtextFile)
                     NSetHeaderTitleRefSetInNGDSGrid(GsSetRef)
@@ -84,7 +84,7 @@ Partial Module UsefulFunction
             Dim asKitchenRef() As String
             Dim aKitchenRefNoSuffix() As String
             ' GiRowChg must be a valid row index here. RowCount > 0 alone does not guarantee it.
-            sKitchenRef = CStr(GfForm.NSETLIST_DGV.Item(0, GiRowChg).Value)
+            sKitchenRef = CStr(GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, GiRowChg).Value)
             asKitchenRef = Split(sKitchenRef, "_")
             '************Gets rid of the suffix:
             aKitchenRefNoSuffix = Split(asKitchenRef(0), " (") 'aKitchenRefNoSuffix(0) becomes only the ref of the Set
@@ -93,7 +93,6 @@ Partial Module UsefulFunction
             Dim sascCSVTextFileLine As String
             Dim asCSVTextFileLine() As String
             Dim sRefOfaKit As String
-            Dim sStatus As String
             Dim sCMP As String
             Dim sGP As String
 
@@ -102,13 +101,13 @@ Partial Module UsefulFunction
             ' match wins. With no match the previous values stay. CDbl follows the current culture
             ' and throws on non-numeric text.
             For Each sascCSVTextFileLine In GsCSVtextFile
-                sRefOfaKit = GetStringFromListPosition(sascCSVTextFileLine, 0)
+                sRefOfaKit = GetStringFromListPosition(sascCSVTextFileLine, CSV_COL_REF_SET)
                 asCSVTextFileLine = Split(sRefOfaKit, "_")
-                sGP = GetStringFromListPosition(sascCSVTextFileLine, 1)
-                sCMP = GetStringFromListPosition(sascCSVTextFileLine, 2)
+                sGP = GetStringFromListPosition(sascCSVTextFileLine, CSV_COL_GROUP_MODEL_SET)
+                sCMP = GetStringFromListPosition(sascCSVTextFileLine, CSV_COL_MODEL_SET)
                 If (sGP = GsGP) And (sCMP = GsCMP) And (asCSVTextFileLine(0) = SKitSetRef) Then
                     ' This reads the row of the Set in the CSV file
-                    GdAmountPointWorkTopSet = CDbl(GetStringFromListPosition(sascCSVTextFileLine, 7))
+                    GdAmountPointWorkTopSet = CDbl(GetStringFromListPosition(sascCSVTextFileLine, CSV_COL_WORKTOP_POINT_SET))
                     ' This saves the amount of pt and euroHT of the WorkTop
                     GdAmountHTWorkTopSet = CDbl(GetStringFromListPosition(sascCSVTextFileLine, CSV_COL_WORKTOP_PRICE_SET))
 
@@ -178,7 +177,7 @@ Partial Module UsefulFunction
         Dim screenRatio As Double
         HScreen = My.Computer.Screen.Bounds.Height
         WScreen = My.Computer.Screen.Bounds.Width
-        screenRatio = CDbl(WScreen / HScreen)
+        screenRatio = WScreen / HScreen
         HForm = GfForm.Size.Height
         WForm = GfForm.Size.Width
         With GfForm
@@ -443,9 +442,9 @@ Partial Module UsefulFunction
             Case "DEU"
                 IsSureFormDeleting = MessageBox.Show("Das Block wird dauerhaft gelöscht!" & vbCrLf & "Wollen Sie fortfahren?", "Achtung", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             Case "HUN"
-                IsSureFormDeleting = MessageBox.Show("A blokk véglegesen törlésre kerül!" + Microsoft.VisualBasic.vbCrLf + "Szeretné folytatni?", "Figyelem", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                IsSureFormDeleting = MessageBox.Show("A blokk véglegesen törlésre kerül!" + vbCrLf + "Szeretné folytatni?", "Figyelem", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             Case "ROM"
-                IsSureFormDeleting = MessageBox.Show("Setul va fi şters definitiv!" + Microsoft.VisualBasic.vbCrLf + "Doriţi să continuaţi?", "Atenţie", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                IsSureFormDeleting = MessageBox.Show("Setul va fi şters definitiv!" + vbCrLf + "Doriţi să continuaţi?", "Atenţie", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             Case Else
                 IsSureFormDeleting = MessageBox.Show("The set will be permanently deleted!" & vbCrLf & "Do you want to continue?", "Warning", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         End Select
