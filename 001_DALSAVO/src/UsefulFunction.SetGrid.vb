@@ -90,8 +90,8 @@ Partial Module UsefulFunction
             aKitchenRefNoSuffix = Split(asKitchenRef(0), " (") 'aKitchenRefNoSuffix(0) becomes only the ref of the Set
             Dim SKitSetRef As String = aKitchenRefNoSuffix(0)
 
-            Dim sascCSVTextFileLine As String
-            Dim asCSVTextFileLine() As String
+            Dim sCSVTextFileLine As String
+            Dim asRefOfaKit() As String
             Dim sRefOfaKit As String
             Dim sCMP As String
             Dim sGP As String
@@ -100,16 +100,16 @@ Partial Module UsefulFunction
             ' Every line matching GP, CMP and set ref overwrites the two amounts, so the last
             ' match wins. With no match the previous values stay. CDbl follows the current culture
             ' and throws on non-numeric text.
-            For Each sascCSVTextFileLine In GsCSVtextFile
-                sRefOfaKit = GetStringFromListPosition(sascCSVTextFileLine, CSV_COL_REF_SET)
-                asCSVTextFileLine = Split(sRefOfaKit, "_")
-                sGP = GetStringFromListPosition(sascCSVTextFileLine, CSV_COL_GROUP_MODEL_SET)
-                sCMP = GetStringFromListPosition(sascCSVTextFileLine, CSV_COL_MODEL_SET)
-                If (sGP = GsGP) And (sCMP = GsCMP) And (asCSVTextFileLine(0) = SKitSetRef) Then
+            For Each sCSVTextFileLine In GsCSVtextFile
+                sRefOfaKit = GetStringFromListPosition(sCSVTextFileLine, CSV_COL_REF_SET)
+                asRefOfaKit = Split(sRefOfaKit, "_")
+                sGP = GetStringFromListPosition(sCSVTextFileLine, CSV_COL_GROUP_MODEL_SET)
+                sCMP = GetStringFromListPosition(sCSVTextFileLine, CSV_COL_MODEL_SET)
+                If (sGP = GsGP) And (sCMP = GsCMP) And (asRefOfaKit(0) = SKitSetRef) Then
                     ' This reads the row of the Set in the CSV file
-                    GdAmountPointWorkTopSet = CDbl(GetStringFromListPosition(sascCSVTextFileLine, CSV_COL_WORKTOP_POINT_SET))
+                    GdAmountPointWorkTopSet = CDbl(GetStringFromListPosition(sCSVTextFileLine, CSV_COL_WORKTOP_POINT_SET))
                     ' This saves the amount of pt and euroHT of the WorkTop
-                    GdAmountHTWorkTopSet = CDbl(GetStringFromListPosition(sascCSVTextFileLine, CSV_COL_WORKTOP_PRICE_SET))
+                    GdAmountHTWorkTopSet = CDbl(GetStringFromListPosition(sCSVTextFileLine, CSV_COL_WORKTOP_PRICE_SET))
 
                 End If
             Next
