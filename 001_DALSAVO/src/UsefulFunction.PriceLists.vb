@@ -13,14 +13,14 @@ Partial Module UsefulFunction
     Sub NPointByHeading(ByVal iObjId As Integer, ByVal sCatHeadingObj As Integer)
 
 
-        If (sCatHeadingObj = "0" Or sCatHeadingObj = "1" Or sCatHeadingObj = "2" Or sCatHeadingObj = "3") And sCatNameObj.ToUpper Like ("*" + sRefSupplierKitName + "*").ToUpper Then
-            Call ValueOfTotalKitchenPoints(iObjId)
+        If (sCatHeadingObj = HEADINGRANK_KITCHEN_0 Or sCatHeadingObj = HEADINGRANK_KITCHEN_1 Or sCatHeadingObj = HEADINGRANK_KITCHEN_2 Or sCatHeadingObj = HEADINGRANK_KITCHEN_3) And sCatNameObj.ToUpper Like ("*" + sRefSupplierKitName + "*").ToUpper Then
+            ValueOfTotalKitchenPoints(iObjId)
 
-        ElseIf sCatHeadingObj = "4" And sCatNameObj.ToUpper Like ("*" + sRefSupplierAppName + "*").ToUpper Then
-            Call ValueOfTotalAppliancePoints(iObjId)
+        ElseIf sCatHeadingObj = HEADINGRANK_APPLIANCE And sCatNameObj.ToUpper Like ("*" + sRefSupplierAppName + "*").ToUpper Then
+            ValueOfTotalAppliancePoints(iObjId)
 
-        ElseIf sCatHeadingObj = "6" And sCatNameObj.ToUpper Like ("*" + sRefSupplierAccName + "*").ToUpper Then
-            Call ValueOfTotalAccessoriePoints(iObjId)
+        ElseIf sCatHeadingObj = HEADINGRANK_ACCESSORIE And sCatNameObj.ToUpper Like ("*" + sRefSupplierAccName + "*").ToUpper Then
+            ValueOfTotalAccessoriePoints(iObjId)
 
         End If
 
@@ -233,15 +233,11 @@ Partial Module UsefulFunction
         'Filling of list comboBox
         For i As Integer = 0 To PriceBaseDataList.Count - 1
 
-            Dim sCurrentValuePricelist As String = INIRead(SpaceIni.PathName.Dir, "BlockSets", PriceBaseDataList(i), Nothing)
-
             ' check if the supplier as already added in setList conbobox
             If INIRead(SpaceIni.PathName.Dir, "BlockSets", PriceBaseDataList(i), Nothing) <> Nothing Then
 
                 'List of set present in comboBox
-                Dim value As String = INIRead(SpaceIni.PathName.Dir, "BlockSets", PriceBaseDataList(i), Nothing)
-
-                GfForm.NPriceListeChoice_CBX.Items.Add(value)
+                GfForm.NPriceListeChoice_CBX.Items.Add(INIRead(SpaceIni.PathName.Dir, "BlockSets", PriceBaseDataList(i), Nothing))
             End If
 
         Next
@@ -309,17 +305,17 @@ Partial Module UsefulFunction
         ' Any failure in this block, such as a row index past the end of the grid, is swallowed
         ' and leaves the later steps undone.
         Try
-            GfForm.NSETLIST_DGV.Item(5, GiRowChg).Value = True
+            GfForm.NSETLIST_DGV.Item(DGV_COL_SEL_SET, GiRowChg).Value = True
             ' The label always goes on row 1, whatever row was flagged.
-            Call AddSetReferenceWithProposed(1, sSetCode)
+            AddSetReferenceWithProposed(1, sSetCode)
             DisplayScrollingDGV(GiRowChg)
 
-            Call ActualizeCoefficientFromConfiguration()
+            ActualizeCoefficientFromConfiguration()
 
             ' GiRowChg is set back to 1 after the coefficients are refreshed, so GiRowChgSel comes
             ' from row 1.
             GiRowChg = 1
-            GiRowChgSel = GfForm.NSETLIST_DGV.Item(6, GiRowChg).Value
+            GiRowChgSel = GfForm.NSETLIST_DGV.Item(DGV_COL_ID_SET, GiRowChg).Value
 
         Catch ex As Exception
 
@@ -343,7 +339,7 @@ Partial Module UsefulFunction
             ' Rows are compared with the part of the code before the first underscore, e.g.
             ' "K12_3" matches a row showing "K12". A row already labelled as proposed no longer
             ' matches.
-            Dim CodeSet As String = GfForm.NSETLIST_DGV.Item(0, k).Value
+            Dim CodeSet As String = GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, k).Value
             Dim sCodeSet() As String = Split(sSetCodeFirst, "_")
 
             If CodeSet = sCodeSet(0) Then
@@ -360,10 +356,10 @@ Partial Module UsefulFunction
                     GiRowChg = k
                 End If
 
-                GfForm.NSETLIST_DGV.Item(5, GiRowChg).Value = True
+                GfForm.NSETLIST_DGV.Item(DGV_COL_SEL_SET, GiRowChg).Value = True
 
                 If IsFirstProposedSetChange = True Then
-                    GfForm.NSETLIST_DGV.Item(0, k).Value = sCodeSet(0)
+                    GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, k).Value = sCodeSet(0)
 
                     ' Message Information => 1 time (as many setchange as selected setref)
                     If bMsgAlreadyDisplay = False Then
@@ -410,16 +406,16 @@ Partial Module UsefulFunction
                     End If
 
                 Else
-                    Call AddSetReferenceWithProposed(k, sCodeSet(0))
+                    AddSetReferenceWithProposed(k, sCodeSet(0))
 
                     DisplayScrollingDGV(k)
 
-                    Call ActualizeCoefficientFromConfiguration()
+                    ActualizeCoefficientFromConfiguration()
 
                 End If
 
                 GiRowChg = k
-                GiRowChgSel = GfForm.NSETLIST_DGV.Item(6, GiRowChg).Value
+                GiRowChgSel = GfForm.NSETLIST_DGV.Item(DGV_COL_ID_SET, GiRowChg).Value
 
                 Exit For
 
@@ -431,25 +427,25 @@ Partial Module UsefulFunction
     Public Sub AddSetReferenceWithProposed(line As Integer, refSet As String)
         If GLanguage = "FRA" Then
             ' Unknown languages fall back to English.
-            GfForm.NSETLIST_DGV.Item(0, line).Value = refSet + " " + "(proposé)"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, line).Value = refSet + " " + "(proposé)"
 
         ElseIf GLanguage = "ESP" Then
-            GfForm.NSETLIST_DGV.Item(0, line).Value = refSet + " " + "(propuesto)"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, line).Value = refSet + " " + "(propuesto)"
 
         ElseIf GLanguage = "ENG" Then
-            GfForm.NSETLIST_DGV.Item(0, line).Value = refSet + " " + "(proposed)"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, line).Value = refSet + " " + "(proposed)"
 
         ElseIf GLanguage = "DEU" Then
-            GfForm.NSETLIST_DGV.Item(0, line).Value = refSet + " " + "(vorgeschlagen)"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, line).Value = refSet + " " + "(vorgeschlagen)"
 
         ElseIf GLanguage = "HUN" Then
-            GfForm.NSETLIST_DGV.Item(0, line).Value = refSet + " " + "(ajánlatok)"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, line).Value = refSet + " " + "(ajánlatok)"
 
         ElseIf GLanguage = "ROM" Then
-            GfForm.NSETLIST_DGV.Item(0, line).Value = refSet + " " + "(propus)"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, line).Value = refSet + " " + "(propus)"
 
         Else
-            GfForm.NSETLIST_DGV.Item(0, line).Value = refSet + " " + "(proposed)"
+            GfForm.NSETLIST_DGV.Item(DGV_COL_REF_SET, line).Value = refSet + " " + "(proposed)"
 
         End If
 
@@ -465,12 +461,12 @@ Partial Module UsefulFunction
                 ' Settings are read again for every row checked until a flagged one is found.
                 ReadDisplayCalculateSetting()
 
-                If GfForm.NSETLIST_DGV.Item(5, k).Value = True Then
+                If GfForm.NSETLIST_DGV.Item(DGV_COL_SEL_SET, k).Value = True Then
                     GiRowChg = k
-                    GiRowChgSel = GfForm.NSETLIST_DGV.Item(6, GiRowChg).Value
+                    GiRowChgSel = GfForm.NSETLIST_DGV.Item(DGV_COL_ID_SET, GiRowChg).Value
                     NChangeSetRefAndValue(GsCSVtextFile)
 
-                    Call NSetHeaderTitleRefSetInNGDSGrid(GsSetRef)
+                    NSetHeaderTitleRefSetInNGDSGrid(GsSetRef)
 
                     Exit For
                 End If
@@ -481,12 +477,8 @@ Partial Module UsefulFunction
     End Sub
 
     Sub DisplayScrollingDGV(line As Integer)
-        Dim startDisplay As Integer
-
         If line > 1 Then
-            startDisplay = line - 2
-
-            GfForm.NSETLIST_DGV.FirstDisplayedScrollingRowIndex = startDisplay
+            GfForm.NSETLIST_DGV.FirstDisplayedScrollingRowIndex = line - 2
         End If
     End Sub
 
@@ -565,7 +557,7 @@ Partial Module UsefulFunction
             Select Case .NPurchase_CHB.CheckState
                 Case CheckState.Checked
                     .Purchase_TBX.Visible = True
-                    .Purchase_TBX.Text = .NSETLIST_DGV.Item(1, GiRowChg).Value
+                    .Purchase_TBX.Text = .NSETLIST_DGV.Item(DGV_COL_PA_SET, GiRowChg).Value
 
                 Case CheckState.Unchecked
                     .Purchase_TBX.Visible = False
