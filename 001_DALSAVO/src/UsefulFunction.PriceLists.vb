@@ -10,16 +10,16 @@ Partial Module UsefulFunction
     ''' when the category name contains the matching supplier name, ignoring case. The integer
     ''' heading is compared with strings through VB conversion. Any other code does nothing.
     ''' </summary>
-    Sub NPointByHeading(ByVal iObjId As Integer, ByVal sCatHeadingObj As Integer)
+    Sub NPointByHeading(ByVal iObjId As Integer, ByVal iCatHeadingObj As Integer)
 
 
-        If (sCatHeadingObj = HEADINGRANK_KITCHEN_0 Or sCatHeadingObj = HEADINGRANK_KITCHEN_1 Or sCatHeadingObj = HEADINGRANK_KITCHEN_2 Or sCatHeadingObj = HEADINGRANK_KITCHEN_3) And sCatNameObj.ToUpper Like ("*" + sRefSupplierKitName + "*").ToUpper Then
+        If (iCatHeadingObj = HEADINGRANK_KITCHEN_0 Or iCatHeadingObj = HEADINGRANK_KITCHEN_1 Or iCatHeadingObj = HEADINGRANK_KITCHEN_2 Or iCatHeadingObj = HEADINGRANK_KITCHEN_3) And sCatNameObj.ToUpper Like ("*" + sRefSupplierKitName + "*").ToUpper Then
             ValueOfTotalKitchenPoints(iObjId)
 
-        ElseIf sCatHeadingObj = HEADINGRANK_APPLIANCE And sCatNameObj.ToUpper Like ("*" + sRefSupplierAppName + "*").ToUpper Then
+        ElseIf iCatHeadingObj = HEADINGRANK_APPLIANCE And sCatNameObj.ToUpper Like ("*" + sRefSupplierAppName + "*").ToUpper Then
             ValueOfTotalAppliancePoints(iObjId)
 
-        ElseIf sCatHeadingObj = HEADINGRANK_ACCESSORIE And sCatNameObj.ToUpper Like ("*" + sRefSupplierAccName + "*").ToUpper Then
+        ElseIf iCatHeadingObj = HEADINGRANK_ACCESSORIE And sCatNameObj.ToUpper Like ("*" + sRefSupplierAccName + "*").ToUpper Then
             ValueOfTotalAccessoriePoints(iObjId)
 
         End If
@@ -290,13 +290,13 @@ Partial Module UsefulFunction
 
 #Region "Display/Flag Best or cheapest set in setlist DGV"
 
-    Public Sub NFlagCheapestSetInDGV(ByVal GiSessionId As Integer, sSetCode As String)
+    Public Sub NFlagCheapestSetInDGV(ByVal iSessionId As Integer, sSetCode As String)
         Dim RowChgParameter As New Parameter("GiRowChg", "KeyScnSetRowChange")
-        Dim AResult As String = GoScene.SceneGetCustomInfo(GiSessionId, "KeyScnSetRowChange")
+        Dim sStoredRowChg As String = GoScene.SceneGetCustomInfo(iSessionId, "KeyScnSetRowChange")
 
         ' A missing stored row becomes 0, which maps to row 1; row 0 is never flagged here.
-        If AResult = Nothing Then AResult = "0"
-        GiRowChg = AResult
+        If sStoredRowChg = Nothing Then sStoredRowChg = "0"
+        GiRowChg = sStoredRowChg
 
         If GiRowChg = 0 Then
             GiRowChg = 1
@@ -323,7 +323,7 @@ Partial Module UsefulFunction
 
     End Sub
 
-    Public Sub NFlagBestSetInDGV(ByVal GiSessionId As Integer, ByVal sSetCodeFirst As String, ByVal sSetPriceFirst As String, ByVal dSetDiff As Double, ByVal sSetCode As String, ByVal sSetPrice As String)
+    Public Sub NFlagBestSetInDGV(ByVal iSessionId As Integer, ByVal sSetCodeFirst As String, ByVal sSetPriceFirst As String, ByVal dSetDiff As Double, ByVal sSetCode As String, ByVal sSetPrice As String)
         Dim IsFirstProposedSetChange As Boolean = False
 
         ' A missing first code falls back to GsSetRef: a set was already chosen for the scene, so
@@ -345,10 +345,10 @@ Partial Module UsefulFunction
             If CodeSet = sCodeSet(0) Then
 
                 Dim RowChgParameter As New Parameter("GiRowChg", "KeyScnSetRowChange")
-                Dim AResult As String = GoScene.SceneGetCustomInfo(GiSessionId, "KeyScnSetRowChange")
+                Dim sStoredRowChg As String = GoScene.SceneGetCustomInfo(iSessionId, "KeyScnSetRowChange")
 
-                If AResult = Nothing Then AResult = "0"
-                GiRowChg = AResult
+                If sStoredRowChg = Nothing Then sStoredRowChg = "0"
+                GiRowChg = sStoredRowChg
 
                 ' A stored row from the scene wins over the matched row k for the flag, but the
                 ' label, the scroll and GiRowChg at the end use k.
