@@ -63,7 +63,7 @@ Partial Module UsefulFunction
 
         ' Resets the price heading before the recompute so the recompute does not start from the
         ' old heading.
-        GbOk = GoScene.HeadingSetInfo(GiSessionId, 0, "0", 1)
+        GbOk = GoScene.HeadingSetInfo(GiSessionId, 0, "0", HDRINFO_DISCOUNTVALUE)
         ' The recompute runs after the KeySet keys above are cleared but before the KeyScnSet keys
         ' below, so those keys still hold their old values while it runs. Moving this call changes
         ' which saved values are present during the recompute.

@@ -175,7 +175,7 @@ Partial Friend Module UsefulFunction
         ' A fixed Danish culture gives a comma decimal separator and no grouping, so 1234.5
         ' becomes "1234,50" whatever the machine's settings. The other numeric keys follow the
         ' current culture instead.
-        sPurchaseHT = Convert.ToDouble(GdPurchasePrice).ToString("0.00", System.Globalization.CultureInfo.CreateSpecificCulture("da-DK"))
+        sPurchaseHT = GdPurchasePrice.ToString("0.00", System.Globalization.CultureInfo.CreateSpecificCulture("da-DK"))
 
 
         sBlocPriceHT = GdSetPriceInScnHT
@@ -276,13 +276,13 @@ Partial Friend Module UsefulFunction
 
         GbOk = GoScene.SceneSetCustomInfo(GiSessionId, CStr(GdAppliancePointSet), "KeyScnSetAppliancePointSet")
         GbOk = GoScene.SceneSetCustomInfo(GiSessionId, CStr(GdApplianceHTSet), "KeyScnSetApplianceHT")
-        GbOk = GoScene.SceneSetCustomInfo(GiSessionId, "4", "KeyScnSetApplianceHeading")
+        GbOk = GoScene.SceneSetCustomInfo(GiSessionId, HEADINGRANK_APPLIANCE, "KeyScnSetApplianceHeading")
         GbOk = GoScene.SceneSetCustomInfo(GiSessionId, GsCoefAAppliance, "KeyScnSetPurchaseCoefficientAppliance")
         GbOk = GoScene.SceneSetCustomInfo(GiSessionId, GsCoefVAppliance, "KeyScnSetSellCoefficientAppliance")
 
         GbOk = GoScene.SceneSetCustomInfo(GiSessionId, CStr(GdAccessoriePointSet), "KeyScnSetAccessoriePointSet")
         GbOk = GoScene.SceneSetCustomInfo(GiSessionId, CStr(GdAccessorieHTSet), "KeyScnSetAccessorieHT")
-        GbOk = GoScene.SceneSetCustomInfo(GiSessionId, "6", "KeyScnSetAccessorieHeading")
+        GbOk = GoScene.SceneSetCustomInfo(GiSessionId, HEADINGRANK_ACCESSORIE, "KeyScnSetAccessorieHeading")
         GbOk = GoScene.SceneSetCustomInfo(GiSessionId, GsCoefAAccessorie, "KeyScnSetPurchaseCoefficientAccessorie")
         GbOk = GoScene.SceneSetCustomInfo(GiSessionId, GsCoefVAccessorie, "KeyScnSetSellCoefficientAccessorie")
 
