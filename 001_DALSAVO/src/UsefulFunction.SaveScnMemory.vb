@@ -26,10 +26,10 @@ Partial Friend Module UsefulFunction
         Dim sSuppAppliancePoint As String
         Dim sSuppAccessorieHT As String
         Dim sSuppAccessoriePoint As String
+        Dim sSuppPlusKitchenHT As String
         Dim sSuppPlusWorkTopHT As String
-        Dim sSuppPlusWorkTopPoint As String
         Dim sSuppPlusApplianceHT As String
-        Dim sSuppPlusAccessoriePoint As String
+        Dim sSuppPlusAccessorieHT As String
         Dim sTotalHT As String
         Dim sTotalPoint As String
         Dim sPurchaseHT As String
@@ -119,36 +119,36 @@ Partial Friend Module UsefulFunction
         End If
 
         If (GdSupplementKitchen > 0) Then
-            sSuppPlusWorkTopHT = GdSupplementKitchen
+            sSuppPlusKitchenHT = GdSupplementKitchen
         Else
-            sSuppPlusWorkTopHT = "-"
+            sSuppPlusKitchenHT = "-"
         End If
 
         ' Stays a single space when the work top box is unchecked or when no branch below applies,
         ' for example when both supplements are zero.
-        sSuppPlusWorkTopPoint = " "
+        sSuppPlusWorkTopHT = " "
         Dim dDiff As Double
         If (GfForm.WTSet_CHB.CheckState = CheckState.Checked) Then
             ' dDiff is the negated sum of the furniture and work top supplements. Only two cases
             ' store a number; every other case keeps the space.
             dDiff = -GdSupplementKitchen - GdSupplementWorkTop
             If (dDiff > 0 And GdSupplementKitchen <= 0 And GdSupplementWorkTop <= 0) Then
-                sSuppPlusWorkTopPoint = " "
+                sSuppPlusWorkTopHT = " "
             ElseIf (dDiff > 0 And GdSupplementKitchen <= 0 And GdSupplementWorkTop > 0) Then
-                sSuppPlusWorkTopPoint = " "
+                sSuppPlusWorkTopHT = " "
             ElseIf (dDiff <= 0 And GdSupplementKitchen > 0 And GdSupplementWorkTop <= 0) Then
-                sSuppPlusWorkTopPoint = " "
+                sSuppPlusWorkTopHT = " "
             ElseIf (dDiff > 0 And GdSupplementKitchen > 0 And GdSupplementWorkTop <= 0) Then
-                sSuppPlusWorkTopPoint = " "
+                sSuppPlusWorkTopHT = " "
             ElseIf (dDiff <= 0 And GdSupplementKitchen <= 0 And GdSupplementWorkTop > 0) Then
                 ' Here the work top supplement covers a furniture shortfall, so the stored value
                 ' is the net amount. For example furniture -50 and work top 80 give dDiff -30,
                 ' which stores 30.
-                sSuppPlusWorkTopPoint = Math.Abs(dDiff)
+                sSuppPlusWorkTopHT = Math.Abs(dDiff)
             ElseIf (dDiff <= 0 And GdSupplementKitchen > 0 And GdSupplementWorkTop > 0) Then
                 ' With both supplements positive, only the work top supplement is stored and the
                 ' furniture part is left out.
-                sSuppPlusWorkTopPoint = Math.Abs(GdSupplementWorkTop)
+                sSuppPlusWorkTopHT = Math.Abs(GdSupplementWorkTop)
             End If
         End If
         If (GdSupplementAppliance > 0) Then
@@ -163,9 +163,9 @@ Partial Friend Module UsefulFunction
         dCoefANetAcc = Math.Round(1 - (CDbl(GfSGForm.RemNet_TBX.Text) * 0.01), 2)
 
         If (GdSupplementAccessorie > 0) Then
-            sSuppPlusAccessoriePoint = GdSupplementAccessorie
+            sSuppPlusAccessorieHT = GdSupplementAccessorie
         Else
-            sSuppPlusAccessoriePoint = "-"
+            sSuppPlusAccessorieHT = "-"
         End If
 
         '----------------------------------------------------------
@@ -248,13 +248,12 @@ Partial Friend Module UsefulFunction
         GbOk = GoScene.SceneSetCustomInfo(GiSessionId, sSuppAccessorieHT, "KeySetAccessoriePlusValuePrice")
         GbOk = GoScene.SceneSetCustomInfo(GiSessionId, sSuppAccessoriePoint, "KeySetAccessoriePlusValuePoint")
 
-        ' Key names differ from the variable names here: the furniture supplement goes under
-        ' KeySetFurniturePlusValue, and the work top key gets the net value, which may be a single
-        ' space.
-        GbOk = GoScene.SceneSetCustomInfo(GiSessionId, sSuppPlusWorkTopHT, "KeySetFurniturePlusValue")
-        GbOk = GoScene.SceneSetCustomInfo(GiSessionId, sSuppPlusWorkTopPoint, "KeySetWorkTopPlusValue")
+        ' The furniture supplement goes under KeySetFurniturePlusValue, and the work top key gets
+        ' the net value, which may be a single space.
+        GbOk = GoScene.SceneSetCustomInfo(GiSessionId, sSuppPlusKitchenHT, "KeySetFurniturePlusValue")
+        GbOk = GoScene.SceneSetCustomInfo(GiSessionId, sSuppPlusWorkTopHT, "KeySetWorkTopPlusValue")
         GbOk = GoScene.SceneSetCustomInfo(GiSessionId, sSuppPlusApplianceHT, "KeySetAppliancePlusValue")
-        GbOk = GoScene.SceneSetCustomInfo(GiSessionId, sSuppPlusAccessoriePoint, "KeySetAccessoriePlusValue")
+        GbOk = GoScene.SceneSetCustomInfo(GiSessionId, sSuppPlusAccessorieHT, "KeySetAccessoriePlusValue")
 
         GbOk = GoScene.SceneSetCustomInfo(GiSessionId, sTotalHT, "KeySetTotal")
         GbOk = GoScene.SceneSetCustomInfo(GiSessionId, sPurchaseHT, "KeySetPurchaseTotal")
