@@ -12,17 +12,17 @@ Partial Module UsefulFunction
     ''' </summary>
     Public Sub LoadValueInScnMemory()
         Dim Param As Parameter = New Parameter("GbSETisOK", "KeyScnSetIsPlaced")
-        Dim SETisOK As String = GlobalVariables.GoScene.SceneGetCustomInfo(GlobalVariables.GiSessionId, "KeyScnSetIsPlaced")
+        Dim sSetIsPlaced As String = GlobalVariables.GoScene.SceneGetCustomInfo(GlobalVariables.GiSessionId, "KeyScnSetIsPlaced")
         ' An unset placement key counts as no set placed, and the whole load is skipped. Any other
         ' text is converted to the flag's type on the next line, outside any handler.
-        If SETisOK = "" Then SETisOK = "False"
-        GlobalVariables.GbSETisOK = SETisOK
+        If sSetIsPlaced = "" Then sSetIsPlaced = "False"
+        GlobalVariables.GbSETisOK = sSetIsPlaced
         If GlobalVariables.GbSETisOK Then
             Param = New Parameter("WTSet_CHB", "KeyScnSetWorkTopCheckBox")
-            Dim wTSet_CHB As String = GlobalVariables.GoScene.SceneGetCustomInfo(GlobalVariables.GiSessionId, "KeyScnSetWorkTopCheckBox")
+            Dim sWorkTopChecked As String = GlobalVariables.GoScene.SceneGetCustomInfo(GlobalVariables.GiSessionId, "KeyScnSetWorkTopCheckBox")
             ' Unlike the other keys, an unset worktop checkbox defaults to checked.
-            If wTSet_CHB = "" Then wTSet_CHB = "True"
-            GlobalVariables.GbWTchb = wTSet_CHB
+            If sWorkTopChecked = "" Then sWorkTopChecked = "True"
+            GlobalVariables.GbWTchb = sWorkTopChecked
 
             ' Every value starts at "0" so the conversions in the second block still have
             ' parseable text when the first block stops early on an exception. Execution continues
