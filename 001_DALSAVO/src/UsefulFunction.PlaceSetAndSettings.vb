@@ -275,7 +275,7 @@ Partial Module UsefulFunction
                 "dGoodAmountSetAccessorieA:- " & dGoodAmountSetAccessorieA & vbNewLine &
                 "dGoodSupplementKitchenA:+ " & dGoodSupplementKitchenA & vbNewLine &
                 "dGoodSupplementApplianceA:+ " & dGoodSupplementApplianceA & vbNewLine &
-                "dGooddUnusedAccessorieA: " & dGooddUnusedAccessorieA
+                "dGoodUnusedAccessorieA: " & dGoodUnusedAccessorieA
             MsgBox(sDebug, MsgBoxStyle.OkOnly, "GbDebugPlaceObjPA")
         End If
 
@@ -285,7 +285,7 @@ Partial Module UsefulFunction
                 "dGoodAmountSetAccessorieV:- " & dGoodAmountSetAccessorieV & vbNewLine &
                 "dGoodSupplementKitchenV:+ " & dGoodSupplementKitchenV & vbNewLine &
                 "dGoodSupplementApplianceV:+ " & dGoodSupplementApplianceV & vbNewLine &
-                "dGooddUnusedAccessorieV: " & dGooddUnusedAccessorieV
+                "dGoodUnusedAccessorieV: " & dGoodUnusedAccessorieV
             MsgBox(sDebug, MsgBoxStyle.OkOnly, "GbDebugPlaceObjPV")
         End If
     End Sub

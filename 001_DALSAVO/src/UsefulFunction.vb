@@ -170,8 +170,8 @@ Partial Module UsefulFunction
     Private dGoodSupplementKitchenV As Double = 0
     Private dGoodSupplementApplianceA As Double = 0
     Private dGoodSupplementApplianceV As Double = 0
-    Private dGooddUnusedAccessorieA As Double = 0
-    Private dGooddUnusedAccessorieV As Double = 0
+    Private dGoodUnusedAccessorieA As Double = 0
+    Private dGoodUnusedAccessorieV As Double = 0
     Private dCoefABrut As Double
     Private dCoefANetAcc As Double
     Private dCoefANetApp As Double
