@@ -5,7 +5,7 @@ Partial Module UsefulFunction
 	
 	'Set Ways of Calculation
 	
-	Function ObjectsBelongToGoodCatalog(ByVal GiSessionId As Integer, ByVal iObjId As Integer) As Boolean
+	Function ObjectsBelongToGoodCatalog(ByVal iSessionId As Integer, ByVal iObjId As Integer) As Boolean
 		
 		Dim sObjRef As String
 		Dim sNameObj As String
@@ -13,7 +13,7 @@ Partial Module UsefulFunction
 		Dim sRefTemp As String
 		Dim sData As String
 		
-		sObjRef = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_REF)
+		sObjRef = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjId, OBJINFO_REF)
 		' Split always yields at least one element, so index 0 exists even for an empty reference
 		' string.
 		sRefParts = Split(sObjRef, "_")
@@ -41,17 +41,17 @@ Partial Module UsefulFunction
 			End If
 		Next 
 		
-		sNameObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_CATALOGNAME)
+		sNameObj = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjId, OBJINFO_CATALOGNAME)
 		
 		'Heading Rank for kitchen, appliance and accessorie
-		sCatHeadingObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_HEADINGRANK)
+		sCatHeadingObj = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjId, OBJINFO_HEADINGRANK)
 		
 		'Set the the kitchen reference and price set of kitchen
 		If (sCatHeadingObj = HEADINGRANK_KITCHEN_0 Or sCatHeadingObj = HEADINGRANK_KITCHEN_1 Or sCatHeadingObj = HEADINGRANK_KITCHEN_2 Or sCatHeadingObj = HEADINGRANK_KITCHEN_3) And sNameObj.ToUpper Like ("*" & sRefSupplierKitName & "*").ToUpper Then
 			GlobalVariables.GsCatNameSet = sCatNameObj
 			
 			'Set File name of kitchen to variable
-			GlobalVariables.GsCatFileName = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_CATALOGFILENAME)
+			GlobalVariables.GsCatFileName = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjId, OBJINFO_CATALOGFILENAME)
 			
 			' The set values below are read after this call, so they take whatever totals it
 			' leaves.
@@ -66,17 +66,17 @@ Partial Module UsefulFunction
 			GlobalVariables.GdWorkTopHTSet = GlobalVariables.GdCountWorkTopHT
 			
 			'Set kitchen heading
-			GlobalVariables.GsKitchenHeading = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_HEADINGRANK)
+			GlobalVariables.GsKitchenHeading = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjId, OBJINFO_HEADINGRANK)
 			
 			'Set Purchase Coefficient for kitchen
 			If GlobalVariables.GbAKit = False Then
-				GlobalVariables.GsCoefAKitchen = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_PURCHASECOEFF)
+				GlobalVariables.GsCoefAKitchen = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjId, OBJINFO_PURCHASECOEFF)
 				GlobalVariables.GbAKit = True
 			End If
 			
 			'Set Sale Coefficient for kitchen
 			If GlobalVariables.GbVKit = False Then
-				GlobalVariables.GsCoefVKitchen = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_DEFAULTSALESCOEFF)
+				GlobalVariables.GsCoefVKitchen = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjId, OBJINFO_DEFAULTSALESCOEFF)
 				GlobalVariables.GbVKit = True
 			End If
 			
@@ -96,13 +96,13 @@ Partial Module UsefulFunction
 			
 			'Set purchase Coefficient for appliance
 			If GlobalVariables.GbAApp = False Then
-				GlobalVariables.GsCoefAAppliance = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_PURCHASECOEFF)
+				GlobalVariables.GsCoefAAppliance = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjId, OBJINFO_PURCHASECOEFF)
 				GlobalVariables.GbAApp = True
 			End If
 			
 			'Set Sale Coefficient for appliance
 			If GlobalVariables.GbVApp = False Then
-				GlobalVariables.GsCoefVAppliance = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_DEFAULTSALESCOEFF)
+				GlobalVariables.GsCoefVAppliance = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjId, OBJINFO_DEFAULTSALESCOEFF)
 				GlobalVariables.GbVApp = True
 			End If
 			
@@ -124,13 +124,13 @@ Partial Module UsefulFunction
 			
 			'Set purchase Coefficient for accessorie
 			If GlobalVariables.GbAAcc = False Then
-				GlobalVariables.GsCoefAAccessorie = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_PURCHASECOEFF)
+				GlobalVariables.GsCoefAAccessorie = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjId, OBJINFO_PURCHASECOEFF)
 				GlobalVariables.GbAAcc = True
 			End If
 			
 			'Set Sale Coefficient for accessorie
 			If GlobalVariables.GbVAcc = False Then
-				GlobalVariables.GsCoefVAccessorie = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjId, OBJINFO_DEFAULTSALESCOEFF)
+				GlobalVariables.GsCoefVAccessorie = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjId, OBJINFO_DEFAULTSALESCOEFF)
 				GlobalVariables.GbVAcc = True
 			End If
 			

@@ -13,7 +13,7 @@ Partial Module UsefulFunction
     '-------------------------------------------------------
     'DisplayValue
     '-------------------------------------------------------
-    Sub DisplayValue(ByVal GiSessionId As Integer, ByVal sSetCode As String, ByVal sSetPrice As String, _
+    Sub DisplayValue(ByVal iSessionId As Integer, ByVal sSetCode As String, ByVal sSetPrice As String, _
                     ByVal dSetDiff As Double, ByVal dCoefABrut As Double, ByVal dCoefANetAcc As Double, _
                     ByVal dCoefANetApp As Double, ByVal decCvente As Double)
 
@@ -204,9 +204,9 @@ Partial Module UsefulFunction
         '---------------------
         iRowIndex_AccessoryHead = Convert.ToInt32(GsAccessorieHeading) + 1
 
-        Dim sEstimate_TotalSalePrice_Kitchen As String = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_KitchenHead & "," & iRowIndex_KitchenHead & ",2)")
-        Dim sEstimate_TotalSalePrice_Appliance As String = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_ApplianceHead & "," & iRowIndex_ApplianceHead & ",2)")
-        Dim sEstimate_TotalSalePrice_Accessory As String = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_AccessoryHead & "," & iRowIndex_AccessoryHead & ",2)")
+        Dim sEstimate_TotalSalePrice_Kitchen As String = GoScene.SceneGetKeywordInfo(iSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_KitchenHead & "," & iRowIndex_KitchenHead & ",2)")
+        Dim sEstimate_TotalSalePrice_Appliance As String = GoScene.SceneGetKeywordInfo(iSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_ApplianceHead & "," & iRowIndex_ApplianceHead & ",2)")
+        Dim sEstimate_TotalSalePrice_Accessory As String = GoScene.SceneGetKeywordInfo(iSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_AccessoryHead & "," & iRowIndex_AccessoryHead & ",2)")
 
 
         'Funiture

@@ -12,17 +12,17 @@ Partial Module UsefulFunction
     ''' <summary>
     ''' Compte des objets d'une scene
     ''' </summary>
-    Public Function CountObjectScene(ByVal GiSessionId As Integer) As UShort
+    Public Function CountObjectScene(ByVal iSessionId As Integer) As UShort
         Dim iNbOBj As UShort
         Dim iObjectId As Integer
         Dim sResultat As String
         Dim iHeading As Integer
         Dim dQuantity As Double
-        iNbOBj = GlobalVariables.GoScene.HeadingGetObjectsNb(GiSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED)
+        iNbOBj = GlobalVariables.GoScene.HeadingGetObjectsNb(iSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED)
         ' Headings are indexed from 1. A count of 0 skips the loop.
         For iHeading = 1 To iNbOBj
-            iObjectId = GlobalVariables.GoScene.HeadingGetObjectId(GiSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED, iHeading)
-            sResultat = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, OBJINFO_QUANTITY)
+            iObjectId = GlobalVariables.GoScene.HeadingGetObjectId(iSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED, iHeading)
+            sResultat = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjectId, OBJINFO_QUANTITY)
             ' CDbl parses with the current culture, so a dot is turned into its decimal separator.
             dQuantity = CDbl(sResultat.Replace(".", GsDecimalSeparator))
             ' CInt rounds half to even, so a quantity of 2.5 is stored as 2. The array is indexed

@@ -15,14 +15,14 @@ Partial Module UsefulFunction
     '* Description: Return le nom du model le plus mis dans la scène si le fabriquant
     '* est spécial, sinon retour "100"
     '* Paramètre(s) en entrée:
-    '*       GiSessionId: Session Id de l'application
+    '*       iSessionId: Session Id de l'application
     '*       iObId : ObjId
     '*       iNbObj : Nombre d'objets dans la scène
     '******************************************************************************
     '* Date : 27/12/2013
     '******************************************************************************
     '
-    Public Function ModelScene(ByVal GiSessionId As Int32, iObId As Int32, iNbObj As Int32) As String
+    Public Function ModelScene(ByVal iSessionId As Int32, iObId As Int32, iNbObj As Int32) As String
 
         Dim sRefMPrice As String = ""
         ' Both arrays are sized so that index iObId exists, and only that slot is ever used.
@@ -35,12 +35,12 @@ Partial Module UsefulFunction
         Dim iNbGPNb As Integer
 
         'Get infos
-        sRef = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_REF)
+        sRef = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObId, OBJINFO_REF)
         'Get catalogue name
-        sCatalogName = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_CATALOGNAME)
+        sCatalogName = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObId, OBJINFO_CATALOGNAME)
 
-        sRefM(iObId) = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_MODELPRICECOLUMN)    'Get model Price Column
-        sRefMName(iObId) = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObId, OBJINFO_MODELCODE)   'Get model name
+        sRefM(iObId) = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObId, OBJINFO_MODELPRICECOLUMN)    'Get model Price Column
+        sRefMName(iObId) = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObId, OBJINFO_MODELCODE)   'Get model name
 
         'Uniformisation du nom
         If (sRefMName(iObId).Contains("_") = True) Then

@@ -1,6 +1,6 @@
 Partial Module UsefulFunction
 
-    Public Sub NDisplayValue(ByVal GiSessionId As Integer, ByVal sSetCode As String, ByVal sSetPrice As String, ByVal dSetDiff As Double, ByVal dCoefABrut As Double, ByVal dCoefANetAcc As Double, ByVal dCoefANetApp As Double, ByVal decCvente As Double)
+    Public Sub NDisplayValue(ByVal iSessionId As Integer, ByVal sSetCode As String, ByVal sSetPrice As String, ByVal dSetDiff As Double, ByVal dCoefABrut As Double, ByVal dCoefANetAcc As Double, ByVal dCoefANetApp As Double, ByVal decCvente As Double)
         '
         'Ici, on affiche les résultats du calcul de prix de vente net pour
         'cuisine, plan de travail, électroménager et accessoires dans une datagridview.
@@ -147,9 +147,9 @@ Partial Module UsefulFunction
         iRowIndex_ApplianceHead = Convert.ToInt32(GsApplianceHeading) + 1
         iRowIndex_AccessoryHead = Convert.ToInt32(GsAccessorieHeading) + 1
 
-        sEstimate_TotalSalePrice_Kitchen = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_KitchenHead & "," & iRowIndex_KitchenHead & ",2)")
-        sEstimate_TotalSalePrice_Appliance = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_ApplianceHead & "," & iRowIndex_ApplianceHead & ",2)")
-        sEstimate_TotalSalePrice_Accessory = GoScene.SceneGetKeywordInfo(GiSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_AccessoryHead & "," & iRowIndex_AccessoryHead & ",2)")
+        sEstimate_TotalSalePrice_Kitchen = GoScene.SceneGetKeywordInfo(iSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_KitchenHead & "," & iRowIndex_KitchenHead & ",2)")
+        sEstimate_TotalSalePrice_Appliance = GoScene.SceneGetKeywordInfo(iSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_ApplianceHead & "," & iRowIndex_ApplianceHead & ",2)")
+        sEstimate_TotalSalePrice_Accessory = GoScene.SceneGetKeywordInfo(iSessionId, "@Rubrique.TotalVenteHT(" & iRowIndex_AccessoryHead & "," & iRowIndex_AccessoryHead & ",2)")
 
         'Do Not truncate Sceen.Total
         If Math.Abs(dKitchenPointSet - Convert.ToDouble(sEstimate_TotalSalePrice_Kitchen.Replace(".", GsDecimalSeparator))) < 1 Then

@@ -210,7 +210,7 @@ Partial Module UsefulFunction
     ''' <summary>
     ''' Identify the supplier and retrieve the point according to this one
     ''' </summary>
-    Public Function ObjectsBelongToGoodSupplier(ByVal GiSessionId As Integer,
+    Public Function ObjectsBelongToGoodSupplier(ByVal iSessionId As Integer,
                                                 ByVal iNbObj As Integer) As Boolean
 
         Dim bBoolCheck As Boolean = False
@@ -222,16 +222,16 @@ Partial Module UsefulFunction
         ' function returns False.
         For iInd As Integer = 1 To iNbObj
 
-            iObjectId = GlobalVariables.GoScene.HeadingGetObjectId(GiSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED, iInd)
+            iObjectId = GlobalVariables.GoScene.HeadingGetObjectId(iSessionId, OBJLIST_ALLHEADINGS, OBJLIST_FACTORIZED, iInd)
 
             ' Name 
-            sCatNameObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, OBJINFO_CATALOGNAME)
+            sCatNameObj = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjectId, OBJINFO_CATALOGNAME)
             ' Code 
-            sCatCodeObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, OBJINFO_CATALOGCODE)
+            sCatCodeObj = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjectId, OBJINFO_CATALOGCODE)
             ' Heading 
-            sCatHeadingObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, OBJINFO_HEADINGRANK)
+            sCatHeadingObj = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjectId, OBJINFO_HEADINGRANK)
             ' Virtual block 
-            sVirtualBlockObj = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, iObjectVirtualBlock)
+            sVirtualBlockObj = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjectId, iObjectVirtualBlock)
 
             'Ajout 27/03/2017
             If sCatNameObj <> "" Then
@@ -325,8 +325,8 @@ Partial Module UsefulFunction
             ' The test is a case-insensitive substring test using Like. An unrecognised code
             ' leaves the supplier name "", and such an object never matches.
             If sRefSupplierName <> "" AndAlso sCatNameObj.ToUpper Like ("*" & sRefSupplierName & "*").ToUpper Then
-                sSupplierId = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, OBJINFO_SUPPLIERID)
-                sPointValueKitchen = GlobalVariables.GoScene.ObjectGetInfo(GiSessionId, iObjectId, OBJINFO_POINTVALUE)
+                sSupplierId = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjectId, OBJINFO_SUPPLIERID)
+                sPointValueKitchen = GlobalVariables.GoScene.ObjectGetInfo(iSessionId, iObjectId, OBJINFO_POINTVALUE)
                 bBoolCheck = True
                 ' The first matching object wins, and its supplier id and point value are the ones
                 ' kept.
