@@ -1,5 +1,3 @@
-Imports KitchenDraw.DALSAVO
-Imports KitchenDraw.DALSAVO.Files
 ''' <summary>
 ''' Holds the key names under which set data is stored in a design, and moves one value from a
 ''' legacy key to its new key. The key strings are stored in saved designs, so changing one leaves

@@ -1,5 +1,3 @@
-Imports DALSAVO.FileFunction
-Imports DALSAVO.CalculFunction
 Imports KDSDK
 
 Partial Module UsefulFunction

@@ -1,6 +1,5 @@
 Imports System.Runtime.InteropServices
 Imports System.Drawing.Printing
-Imports DALSAVO.frmChild
 Imports System.Windows.Forms
 
 Partial Module UsefulFunction
