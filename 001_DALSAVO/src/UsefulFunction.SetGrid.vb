@@ -30,7 +30,7 @@ Partial Module UsefulFunction
                     For Each sCSVTextFileLine In GsCSVtextFile
                         GsSupplierId = GetStringFromListPosition(sCSVTextFileLine, CSV_COL_SUPPLIER_ID)
                         Select Case GsSupplierId
-                            Case "89", "164"
+                            Case CODE_SUPPLIER_IM, CODE_SUPPLIER_PI
                                 GfForm.WTSet_CHB.Enabled = True
                                 GfForm.WTSet_CHB.Checked = True
                                 GfForm.WTSet_CHB.Visible = True
