@@ -49,7 +49,6 @@ namespace ALVIMEX.Plugin.Word
         public const string QuantityKeyword_fra = "Quantité";
         public const string QuantityKeyword_eng = "Quantity";
 
-        //GAP1066
         public const string WordDicoKeyLangageCode = "Ident";
         #endregion
 
